@@ -34,7 +34,7 @@ Module prmRetriever
 
         Dim ApFullPath As String
         Dim NowProcessID As Integer
-        ApFullPath = ServerData.ApPath + "\prmOldDataCleanUp." + "exe"
+        ApFullPath = IO.Path.Combine(ServerData.ApPath, "prmOldDataCleanUp." + "exe")
         ProcessFork(True, ApFullPath, "prmOldDataCleanUp." + "exe")
 
         tcpL = New TcpListener(Port)
@@ -355,7 +355,7 @@ Module prmRetriever
         Do
             If ProcessAliveCheck("prmOldDataCleanUp." + "exe", ("prmOldDataCleanUp." + "exe").Length, NowProcessID) = False Then
                 If EndFlag = False Then
-                    ApFullPath = ServerData.ApPath + "\prmOldDataCleanUp." + "exe"
+                    ApFullPath = IO.Path.Combine(ServerData.ApPath, "prmOldDataCleanUp." + "exe")
                     ProcessFork(True, ApFullPath, "prmOldDataCleanUp." + "exe")
                 End If
             End If

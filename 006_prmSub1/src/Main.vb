@@ -54,7 +54,7 @@ Module prmSub1
         ApPath = Application.StartupPath
 
         'watcherイメージパス
-        Dim WatcherPath As String = ApPath + "\prmWatcher.exe"
+        Dim WatcherPath As String = IO.Path.Combine(ApPath, "prmWatcher.exe")
 
         'ワークファイル パス
         WorkFilePath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\ProcessRunningMonitor\Client\WorkFile_" + UserName

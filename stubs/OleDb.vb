@@ -1,0 +1,131 @@
+' Stand-in for System.Data.OleDb with the Jet engine (Provider=Microsoft.Jet.OLEDB.4.0), which
+' Mono can't provide: the same class names, with only the members that the programs call, handing
+' the work on to SQLite through Mono.Data.Sqlite. The database file is the one the connection
+' string's Data Source names; the provider and the password are not used.
+Imports System.Globalization
+Imports System.IO
+Imports System.Text.RegularExpressions
+Imports Mono.Data.Sqlite
+
+Namespace Global.System.Data.OleDb
+
+    Public Class OleDbConnection
+        Public Property ConnectionString As String = ""
+        Friend Connection As SqliteConnection
+
+        ' Like Jet, a missing database file is an error: no database is created here.
+        Public Sub Open()
+            Dim Source As Match = Regex.Match(ConnectionString, "Data Source=([^;]*)", RegexOptions.IgnoreCase)
+            Dim DBFile As String = Source.Groups(1).Value.Trim().Replace("\", "/")
+            If Not File.Exists(DBFile) Then
+                Throw New FileNotFoundException("Could not find file '" & DBFile & "'.")
+            End If
+            Connection = New SqliteConnection("Data Source=" & DBFile & ";Version=3")
+            Connection.Open()
+            ' The server programs and the console share the file: wait on a lock instead of failing.
+            Using Pragma As New SqliteCommand("PRAGMA busy_timeout = 30000", Connection)
+                Pragma.ExecuteNonQuery()
+            End Using
+        End Sub
+
+        Public Sub Close()
+            If Connection IsNot Nothing Then
+                Connection.Close()
+                Connection = Nothing
+            End If
+        End Sub
+    End Class
+
+    Public Class OleDbCommand
+        Private ReadOnly Command As SqliteCommand
+
+        Public Sub New(ByVal SqlText As String, ByVal Connection As OleDbConnection)
+            Command = New SqliteCommand(JetToSqlite(SqlText), Connection.Connection)
+        End Sub
+
+        Public ReadOnly Property Parameters As OleDbParameterCollection
+            Get
+                Return New OleDbParameterCollection(Command)
+            End Get
+        End Property
+
+        Public Function ExecuteScalar() As Object
+            Return Command.ExecuteScalar()
+        End Function
+
+        Public Function ExecuteNonQuery() As Integer
+            Return Command.ExecuteNonQuery()
+        End Function
+
+        Public Function ExecuteReader() As OleDbDataReader
+            Return New OleDbDataReader(Command.ExecuteReader())
+        End Function
+
+        ' Jet's date literals become SQLite's text dates: #date# and a quoted text that the current
+        ' culture reads exactly as a general date (with or without its time).
+        Friend Shared Function JetToSqlite(ByVal SqlText As String) As String
+            SqlText = Regex.Replace(SqlText, "#([^#']+)#",
+                Function(m) "'" & SqliteDate(DateTime.Parse(m.Groups(1).Value)) & "'")
+            Return Regex.Replace(SqlText, "'((?:[^']|'')*)'",
+                Function(m)
+                    Dim Culture As DateTimeFormatInfo = DateTimeFormatInfo.CurrentInfo
+                    Dim Formats() As String = {Culture.ShortDatePattern & " " & Culture.LongTimePattern, Culture.ShortDatePattern}
+                    Dim Value As DateTime
+                    If DateTime.TryParseExact(m.Groups(1).Value, Formats, Culture, DateTimeStyles.None, Value) Then
+                        Return "'" & SqliteDate(Value) & "'"
+                    End If
+                    Return m.Value
+                End Function)
+        End Function
+
+        Friend Shared Function SqliteDate(ByVal Value As DateTime) As String
+            Return Value.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
+        End Function
+    End Class
+
+    ' Values for the ? placeholders, in order.
+    Public Class OleDbParameterCollection
+        Private ReadOnly Command As SqliteCommand
+
+        Friend Sub New(ByVal Command As SqliteCommand)
+            Me.Command = Command
+        End Sub
+
+        Public Sub AddWithValue(ByVal Name As String, ByVal Value As Object)
+            If TypeOf Value Is DateTime Then Value = OleDbCommand.SqliteDate(CDate(Value))
+            Command.Parameters.Add(New SqliteParameter With {.Value = Value})
+        End Sub
+    End Class
+
+    Public Class OleDbDataReader
+        Private ReadOnly Reader As SqliteDataReader
+
+        Friend Sub New(ByVal Reader As SqliteDataReader)
+            Me.Reader = Reader
+        End Sub
+
+        Public Function Read() As Boolean
+            Return Reader.Read()
+        End Function
+
+        Public Function GetString(ByVal Ordinal As Integer) As String
+            Return Reader.GetString(Ordinal)
+        End Function
+
+        Public Function GetInt32(ByVal Ordinal As Integer) As Integer
+            Return Reader.GetInt32(Ordinal)
+        End Function
+
+        Public Function GetDateTime(ByVal Ordinal As Integer) As DateTime
+            Return Reader.GetDateTime(Ordinal)
+        End Function
+
+        Public Function GetBoolean(ByVal Ordinal As Integer) As Boolean
+            Return Reader.GetBoolean(Ordinal)
+        End Function
+
+        Public Function IsDBNull(ByVal Ordinal As Integer) As Boolean
+            Return Reader.IsDBNull(Ordinal)
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,215 @@
+/* Stand-in for the Win32 calls that the programs make through kernel32.dll (the INI
+ * profile functions on the .sreg settings files and prmClientInit.ini). Mono's dllmap in
+ * stubs/App.config sends those calls here. Build: gcc -shared -fPIC -o libprmWin32.so -ldl
+ *
+ * Preloaded (LD_PRELOAD) it also stands in for Windows' process names: Mono names another
+ * process after the file that /proc/<pid>/exe links to, which is the Mono runtime for every
+ * program; here that link reads as the program's .exe, as Windows names it. Mono names the
+ * programs that it starts itself after the runtime as long as they run, so a program that a
+ * Mono program starts is started from a child that waits for it (execve below). */
+#define _GNU_SOURCE
+#include <dlfcn.h>
+#include <errno.h>
+#include <signal.h>
+#include <sys/wait.h>
+#include <unistd.h>
+#include <stdio.h>
+#include <stdlib.h>
+#include <string.h>
+
+#define LINE_MAX_LEN 4096
+
+/* The programs name files with '\', as Windows does; MONO_IOMAP=all maps them for managed
+ * code only, so the same mapping is made here. */
+static char *map_path(const char *file)
+{
+    char *path = strdup(file), *c;
+    for (c = path; *c; c++)
+        if (*c == '\\')
+            *c = '/';
+    return path;
+}
+
+static char *trim(char *s)
+{
+    char *end;
+    while (*s == ' ' || *s == '\t')
+        s++;
+    end = s + strlen(s);
+    while (end > s && (end[-1] == '\n' || end[-1] == '\r' || end[-1] == ' ' || end[-1] == '\t'))
+        *--end = '\0';
+    return s;
+}
+
+/* Is this line "[section]"? */
+static int is_section(char *line, const char *section)
+{
+    char *s = trim(line), *close;
+    if (*s != '[' || (close = strchr(s, ']')) == NULL)
+        return 0;
+    *close = '\0';
+    return strcasecmp(trim(s + 1), section) == 0;
+}
+
+/* If this line is "key=value", returns the value. */
+static char *key_value(char *line, const char *key)
+{
+    char *s = trim(line), *eq = strchr(s, '=');
+    if (*s == '[' || eq == NULL)
+        return NULL;
+    *eq = '\0';
+    return strcasecmp(trim(s), key) == 0 ? trim(eq + 1) : NULL;
+}
+
+int GetPrivateProfileStringA(const char *section, const char *key, const char *def,
+                             char *buffer, int size, const char *file)
+{
+    char line[LINE_MAX_LEN], work[LINE_MAX_LEN];
+    const char *value = def ? def : "";
+    char *path = map_path(file), *found = NULL;
+    FILE *f = fopen(path, "r");
+    int in_section = 0, n;
+
+    free(path);
+    if (f != NULL) {
+        while (found == NULL && fgets(line, sizeof line, f) != NULL) {
+            strcpy(work, line);
+            if (trim(work)[0] == '[')
+                in_section = is_section(work, section);
+            else if (in_section)
+                found = key_value(work, key);
+        }
+        fclose(f);
+        if (found != NULL)
+            value = found;
+    }
+    if (size <= 0)
+        return 0;
+    n = (int)strlen(value);
+    if (n > size - 1)
+        n = size - 1;
+    memcpy(buffer, value, n);
+    buffer[n] = '\0';
+    return n;
+}
+
+int GetPrivateProfileString(const char *section, const char *key, const char *def,
+                            char *buffer, int size, const char *file)
+{
+    return GetPrivateProfileStringA(section, key, def, buffer, size, file);
+}
+
+int WritePrivateProfileStringA(const char *section, const char *key, const char *value,
+                               const char *file)
+{
+    char line[LINE_MAX_LEN], work[LINE_MAX_LEN];
+    char *path = map_path(file), *out = NULL;
+    size_t out_len = 0;
+    FILE *f = fopen(path, "r"), *mem = open_memstream(&out, &out_len);
+    int in_section = 0, section_seen = 0, done = 0;
+
+    if (f != NULL) {
+        while (fgets(line, sizeof line, f) != NULL) {
+            strcpy(work, line);
+            if (trim(work)[0] == '[') {
+                if (in_section && !done) {
+                    fprintf(mem, "%s=%s\n", key, value);
+                    done = 1;
+                }
+                in_section = is_section(work, section);
+                section_seen |= in_section;
+            } else if (in_section && !done && key_value(work, key) != NULL) {
+                fprintf(mem, "%s=%s\n", key, value);
+                done = 1;
+                continue;
+            }
+            fputs(line, mem);
+            if (line[strlen(line) - 1] != '\n')
+                fputc('\n', mem);
+        }
+        fclose(f);
+    }
+    if (!done) {
+        if (!section_seen)
+            fprintf(mem, "[%s]\n", section);
+        fprintf(mem, "%s=%s\n", key, value);
+    }
+    fclose(mem);
+    f = fopen(path, "w");
+    free(path);
+    if (f == NULL) {
+        free(out);
+        return 0;
+    }
+    fwrite(out, 1, out_len, f);
+    fclose(f);
+    free(out);
+    return 1;
+}
+
+static ssize_t (*real_readlink)(const char *, char *, size_t);
+
+ssize_t readlink(const char *path, char *buffer, size_t size)
+{
+    char cmdline[LINE_MAX_LEN], *arg, *name;
+    FILE *f;
+    size_t n = strlen(path), len;
+    int pid;
+
+    if (real_readlink == NULL)
+        real_readlink = (ssize_t (*)(const char *, char *, size_t))dlsym(RTLD_NEXT, "readlink");
+    if (sscanf(path, "/proc/%d/exe", &pid) != 1 || pid == getpid() || strcmp(path + n - 4, "/exe") != 0)
+        return real_readlink(path, buffer, size);
+    snprintf(cmdline, sizeof cmdline, "/proc/%d/cmdline", pid);
+    if ((f = fopen(cmdline, "r")) != NULL) {
+        len = fread(cmdline, 1, sizeof cmdline - 1, f);
+        fclose(f);
+        cmdline[len] = '\0';
+        /* The first argument that names an .exe is the program that the runtime runs. */
+        for (arg = cmdline; arg < cmdline + len; arg += strlen(arg) + 1) {
+            n = strlen(arg);
+            if (n > 4 && strcasecmp(arg + n - 4, ".exe") == 0) {
+                name = map_path(arg);
+                n = strlen(name) < size ? strlen(name) : size;
+                memcpy(buffer, name, n);
+                free(name);
+                return (ssize_t)n;
+            }
+        }
+    }
+    return real_readlink(path, buffer, size);
+}
+
+static int names_exe(char *const argv[])
+{
+    size_t n;
+    for (; *argv != NULL; argv++)
+        if ((n = strlen(*argv)) > 4 && strcasecmp(*argv + n - 4, ".exe") == 0)
+            return 1;
+    return 0;
+}
+
+int execve(const char *file, char *const argv[], char *const envp[])
+{
+    static int (*real_execve)(const char *, char *const[], char *const[]);
+    char self[LINE_MAX_LEN];
+    ssize_t n;
+    pid_t child;
+    int status = 0;
+
+    if (real_execve == NULL)
+        real_execve = (int (*)(const char *, char *const[], char *const[]))dlsym(RTLD_NEXT, "execve");
+    if (real_readlink == NULL)
+        real_readlink = (ssize_t (*)(const char *, char *, size_t))dlsym(RTLD_NEXT, "readlink");
+    n = real_readlink("/proc/self/exe", self, sizeof self - 1);
+    self[n > 0 ? n : 0] = '\0';
+    if (strstr(self, "/mono") != NULL && names_exe(argv)) {
+        signal(SIGCHLD, SIG_DFL);
+        if ((child = fork()) > 0) {
+            while (waitpid(child, &status, 0) < 0 && errno == EINTR)
+                ;
+            _exit(WIFEXITED(status) ? WEXITSTATUS(status) : 1);
+        }
+    }
+    return real_execve(file, argv, envp);
+}
