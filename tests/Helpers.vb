@@ -118,7 +118,7 @@ Module Helpers
     Sub TypeInto(ByVal Name As String, ByVal Text As String)
         Click(Name)
         Run("key End " & String.Join(" ", Enumerable.Repeat("BackSpace", 20)))
-        Run("type " & Text)
+        If Text <> "" Then Run("type " & Text)
     End Sub
 
     Function Run(ByVal Arguments As String) As String
