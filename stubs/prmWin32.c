@@ -1,6 +1,7 @@
 /* Stand-in for the Win32 calls that the programs make through kernel32.dll (the INI
- * profile functions on the .sreg settings files and prmClientInit.ini). Mono's dllmap in
- * stubs/App.config sends those calls here. Build: gcc -shared -fPIC -o libprmWin32.so -ldl
+ * profile functions on the .sreg settings files and prmClientInit.ini) and shell32.dll
+ * (ShellExecuteA, which opens a file with xdg-open). Mono's dllmap in stubs/App.config sends
+ * those calls here. Build: gcc -shared -fPIC -o libprmWin32.so -ldl
  *
  * Preloaded (LD_PRELOAD) it also stands in for Windows' process names: Mono names another
  * process after the file that /proc/<pid>/exe links to, which is the Mono runtime for every
@@ -11,6 +12,7 @@
 #include <dlfcn.h>
 #include <errno.h>
 #include <signal.h>
+#include <spawn.h>
 #include <sys/wait.h>
 #include <unistd.h>
 #include <stdio.h>
@@ -145,6 +147,19 @@ int WritePrivateProfileStringA(const char *section, const char *key, const char 
     fclose(f);
     free(out);
     return 1;
+}
+
+/* Opens the file with the desktop's program for it; over 32 when that started, as on Windows. */
+int ShellExecuteA(int hwnd, const char *operation, const char *file, const char *parameters,
+                  const char *directory, int show)
+{
+    extern char **environ;
+    char *path = map_path(file), *argv[] = {"xdg-open", path, NULL};
+    pid_t pid;
+    int failed = posix_spawnp(&pid, "xdg-open", NULL, NULL, argv, environ);
+
+    free(path);
+    return failed ? 2 : 33;
 }
 
 static ssize_t (*real_readlink)(const char *, char *, size_t);

@@ -7,6 +7,8 @@ Imports System.Drawing.Printing
 Partial Public Class frmConsole
     Inherits System.Windows.Forms.Form
 
+    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+
     ''' <summary>
     ''' Builds PrintData, the text used for printing or CSV, from the grid of the list chosen by
     ''' DispDataS (1 to 6). Sw goes between fields and Sw2 goes between the third and fourth cells,

@@ -5,20 +5,197 @@ Option Explicit On
 Partial Public Class frmConsole
     Inherits System.Windows.Forms.Form
 #Region " Windows フォーム デザイナで生成されたコード "
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
     ''ＣＳＶ出力追加
 
 #Region "コントロール宣言(Control Declare)"
-
+    Friend WithEvents 監視対象除外プロセス登録EToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OFDE As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents DataGridViewTextBoxColumn22 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn23 As System.Windows.Forms.DataGridViewTextBoxColumn
 
 #End Region
 #End Region
 #Region "Class宣言(class Declare)"
+    'タブの並び
+    Private Class Disp
+        Public Enum DispD
+            Ichiran = 0
+            Users = 1
+            Machine = 2
+            Files = 3
+            Program = 4
+            Other = 5
+        End Enum
+    End Class
 
+    '警告表示数の確認を検索中に行ったか
+    Private WarningAsked As Boolean
 #End Region
 #Region "定数定義(Constant Define)"
 
 #End Region
 #Region "独自関数(User's Function)"
+    ''' <summary>
+    ''' From DispIndex (0 to 10: 1 to 11 months, 11: one year, 12: two years, 13: all) sets the
+    ''' From year and month so that From to To spans that many months, and the four labels.
+    ''' </summary>
+    Private Sub CB1Edit()
+        Dim Months() As Integer = {1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 24}
+        '期間の設定前（フォーム作成中）
+        If DispToY = 0 Then
+            Exit Sub
+        End If
+        lbToY.Text = DispToY.ToString
+        lbToM.Text = DispToM.ToString
+        If DispIndex = 13 Then
+            lbFromY.Text = ""
+            lbFromM.Text = ""
+        Else
+            Dim FromDate As Date = New Date(DispToY, DispToM, 1).AddMonths(1 - Months(DispIndex))
+            DispFromY = FromDate.Year
+            DispFromM = FromDate.Month
+            lbFromY.Text = DispFromY.ToString
+            lbFromM.Text = DispFromM.ToString
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The condition on dbDateTime for the period: from the first day of From's month to before
+    ''' the first day of the month after To (only the upper bound for すべて).
+    ''' </summary>
+    Private Sub DateSQL(ByRef Where As String)
+        Where = ""
+        If DispIndex <> 13 Then
+            Where = "dbDateTime >= #" & Format(New Date(DispFromY, DispFromM, 1)) & "# AND "
+        End If
+        Where = Where & "dbDateTime < #" & Format(New Date(DispToY, DispToM, 1).AddMonths(1)) & "# "
+    End Sub
+
+    ''' <summary>
+    ''' Reads the AccessInfo rows for Where after those already in AccessInfoTbl, sorts them and
+    ''' shows the whole table in the selected tab's grid. Past WarningCount it asks once in a
+    ''' search (a search starts with AccessInfoTblCount = 0) whether to go on.
+    ''' </summary>
+    Private Sub DataEdit(ByVal Where As String, ByVal SQLOKSw As String, ByRef DispCount As Integer)
+        Dim RecCount As Integer
+        Dim RecCnt As Integer = 0
+        Dim i As Integer
+        Dim TabNo As Integer = Tab.SelectedIndex + 1
+
+        If AccessInfoTblCount = 0 Then
+            StopFlag = False
+            WarningAsked = False
+        End If
+        If Not StopFlag Then
+            If DBFunctionPrm.DBOpen(DBFunctionPrm.cn1, ServerData.DBName, ServerData.DBPath, SQLOKSw) = False Then
+                End
+            End If
+            If DBFunctionPrm.RecordCountGet(DBFunctionPrm.cn1, DBFunctionPrm.cmd1, DBFunctionPrm.dr1, ServerData.DBName, "AccessInfo", Where, RecCount, SQLOKSw) = False Then
+                End
+            End If
+            If WarningAsked = False And AccessInfoTblCount + RecCount > WarningCount Then
+                WarningAsked = True
+                If MsgBox(Msg2, MsgBoxStyle.YesNo, Title) = MsgBoxResult.No Then
+                    StopFlag = True
+                    MsgBox(Msg4, MsgBoxStyle.OkOnly, Title)
+                End If
+            End If
+            If Not StopFlag And RecCount > 0 Then
+                ReDim Preserve AccessInfoTbl(AccessInfoTblCount + RecCount)
+                For i = 1 To RecCount
+                    If DBFunctionPrm.RecordGet(DBFunctionPrm.cn1, DBFunctionPrm.cmd1, DBFunctionPrm.dr1, ServerData.DBName, "AccessInfo", Where, RecCnt, SQLOKSw) = False Then
+                        End
+                    End If
+                    AccessInfoTblCount = AccessInfoTblCount + 1
+                    AccessInfoSet(AccessInfoTblCount)
+                Next
+            End If
+            If DBFunctionPrm.DBClose(DBFunctionPrm.cn1, SQLOKSw) = False Then
+                End
+            End If
+        End If
+        TBLSort(0)
+
+        '表示（日時、ユーザ、マシン、プロセス、プログラム名）
+        ProcessInfoGet()
+        Dim DGV As DataGridView = {dgvIchiran, dgvUser, dgvMachine, dgvFile, dgvProgram, dgvOther}(TabNo - 1)
+        DGV.Rows.Clear()
+        For i = 1 To AccessInfoTblCount
+            Dim ProgramName As String = ""
+            For j As Integer = 1 To ProcessInfoCnt
+                If ProcessInfoTbl(j).ProcessName = AccessInfoTbl(i).ProcessName Then
+                    ProgramName = ProcessInfoTbl(j).ProcessRealName
+                    Exit For
+                End If
+            Next
+            With AccessInfoTbl(i)
+                DGV.Rows.Add(Format(.wDate, "yyyy/MM/dd HH:mm:ss"), .UserName, .MachineName, .ProcessName, ProgramName)
+            End With
+        Next
+        DispCount = AccessInfoTblCount
+
+        '検索した期間（プレビュー・印刷・テキスト出力用）
+        DispIndexFp(TabNo) = DispIndex
+        DispFromYFp(TabNo) = DispFromY
+        DispFromMFp(TabNo) = DispFromM
+        DispToYFp(TabNo) = DispToY
+        DispToMFp(TabNo) = DispToM
+        DispDataS = TabNo
+    End Sub
+
+    ''' <summary>
+    ''' Every ProcessInfo row into ServerData.ProcessInfoTbl(1 to ProcessInfoCnt).
+    ''' </summary>
+    Private Sub ProcessInfoGet()
+        Dim RecCnt As Integer = 0
+        If DBFunctionPrm.DBOpen(DBFunctionPrm.cn1, ServerData.DBName, ServerData.DBPath, "090") = False Then
+            End
+        End If
+        If DBFunctionPrm.RecordCountGet(DBFunctionPrm.cn1, DBFunctionPrm.cmd1, DBFunctionPrm.dr1, ServerData.DBName, "ProcessInfo", "", ProcessInfoCnt, "091") = False Then
+            End
+        End If
+        ReDim ProcessInfoTbl(ProcessInfoCnt)
+        For i As Integer = 1 To ProcessInfoCnt
+            If DBFunctionPrm.RecordGet(DBFunctionPrm.cn1, DBFunctionPrm.cmd1, DBFunctionPrm.dr1, ServerData.DBName, "ProcessInfo", "", RecCnt, "092") = False Then
+                End
+            End If
+            With ProcessInfoTbl(i)
+                .ProcessName = If(DBFunctionPrm.dr1.IsDBNull(0), "", DBFunctionPrm.dr1.GetString(0))
+                .ProcessRealName = If(DBFunctionPrm.dr1.IsDBNull(1), "", DBFunctionPrm.dr1.GetString(1))
+            End With
+        Next
+        If DBFunctionPrm.DBClose(DBFunctionPrm.cn1, "093") = False Then
+            End
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows the period that the selected tab was last searched with, when it has been.
+    ''' </summary>
+    Private Sub ReDraw()
+        Dim TabNo As Integer = Tab.SelectedIndex + 1
+        If DispToYFp(TabNo) = 0 Then
+            Exit Sub
+        End If
+        DispToY = DispToYFp(TabNo)
+        DispToM = DispToMFp(TabNo)
+        DispIndex = DispIndexFp(TabNo)
+        CB1.SelectedIndex = DispIndex
+        CB1Edit()
+    End Sub
     ''' <summary>
     ''' Copies the current row of DBFunctionPrm.dr1 into ServerData.AccessInfoTbl(i), so the reader
     ''' must already be on a row. NULL in columns 2, 3, 4, 9 or 10 becomes "". Columns 0, 1 and 5 to
@@ -134,6 +311,116 @@ Partial Public Class frmConsole
     End Sub
 #End Region
 #Region "コントロールイベント(Control Event)"
+    Private Sub frmConsole_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ApPath = Application.StartupPath
+        ServerData.DBName = "prmDatabase"
+        ServerData.DBPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\ProcessRunningMonitor"
+        ServerData.DBFullPath = ServerData.DBPath + "\" + ServerData.DBName + "." + Ext
+        If IO.File.Exists(ServerData.DBFullPath) = False Then
+            MsgBox(Msg1, MsgBoxStyle.OkOnly, Title)
+            End
+        End If
+
+        RegWk = GetReg(RegConsoleKey, RegWarningCount)
+        If RegWk = "" Then
+            WarningCount = 10000
+        Else
+            WarningCount = Integer.Parse(RegWk)
+        End If
+
+        'ライセンス（Controlテーブル）
+        Dim RecCnt As Integer = 0
+        If DBFunctionPrm.DBOpen(DBFunctionPrm.cn1, ServerData.DBName, ServerData.DBPath, "001") = False Then
+            End
+        End If
+        If DBFunctionPrm.RecordGet(DBFunctionPrm.cn1, DBFunctionPrm.cmd1, DBFunctionPrm.dr1, ServerData.DBName, "Control", "", RecCnt, "002") = False Then
+            End
+        End If
+        With ControlTbl
+            .FirstAccessDate = DBFunctionPrm.dr1.GetDateTime(0)
+            .RegFlag = DBFunctionPrm.dr1.GetBoolean(1)
+            .UName = If(DBFunctionPrm.dr1.IsDBNull(2), "", DBFunctionPrm.dr1.GetString(2))
+            .PWD = If(DBFunctionPrm.dr1.IsDBNull(3), "", DBFunctionPrm.dr1.GetString(3))
+            .ExpireFlag = DBFunctionPrm.dr1.GetBoolean(4)
+        End With
+        If DBFunctionPrm.DBClose(DBFunctionPrm.cn1, "003") = False Then
+            End
+        End If
+        Touroku = ControlTbl.RegFlag
+        If Touroku = False Then
+            My.Forms.frmReg.ShowDialog()
+            My.Forms.frmReg.Close()
+        End If
+
+        '集計期間：今月まで１ヶ月分
+        DispToY = Now.Year
+        DispToM = Now.Month
+        DispIndex = 0
+        CB1.SelectedIndex = 0
+        CB1Edit()
+    End Sub
+
+    'プロセス名称登録（CSV：プロセス名,プログラム名）
+    Private Sub プロセス名称登録PToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles プロセス名称登録PToolStripMenuItem.Click
+        Dim FNo As Integer
+        Dim bufDec() As String
+
+        With OFD
+            .Title = "プロセス名称登録"
+            .FileName = ""
+            .InitialDirectory = ApPath
+        End With
+        If OFD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            FNo = FreeFile()
+            FileOpen(FNo, OFD.FileName, OpenMode.Input)
+            If DBFunctionPrm.DBOpen(DBFunctionPrm.cn1, DBName, DBPath, "886") = False Then
+                End
+            End If
+            Try
+                Do Until EOF(FNo)
+                    bufDec = Split(LineInput(FNo), ",")
+                    If bufDec.Length >= 2 AndAlso bufDec(0) <> "" And bufDec(1) <> "" Then
+                        If LenB(bufDec(1)) > 64 Then
+                            bufDec(1) = MidB(bufDec(1), 1, 64)
+                        End If
+                        DBFunctionPrm.cmd1 = New OleDb.OleDbCommand("UPDATE ProcessInfo SET ProcessRealName = ? WHERE ProcessName = ?", DBFunctionPrm.cn1)
+                        DBFunctionPrm.cmd1.Parameters.AddWithValue("ProcessRealName", bufDec(1))
+                        DBFunctionPrm.cmd1.Parameters.AddWithValue("ProcessName", bufDec(0))
+                        DBFunctionPrm.cmd1.ExecuteNonQuery()
+                    End If
+                Loop
+                MsgBox(Msg16, MsgBoxStyle.OkOnly, Title)
+            Catch ex As Exception
+            End Try
+            If DBFunctionPrm.DBClose(DBFunctionPrm.cn1, "887") = False Then
+                End
+            End If
+            FileClose(FNo)
+        End If
+    End Sub
+
+    Private Sub プロセス名称一覧QToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles プロセス名称一覧QToolStripMenuItem.Click
+        frmProcessList.ShowDialog()
+        frmProcessList.Close()
+    End Sub
+
+    '監視対象除外プロセス登録（1行1プロセス名のテキスト → データベースフォルダのExceptTxt）
+    Private Sub 監視対象除外プロセス登録EToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 監視対象除外プロセス登録EToolStripMenuItem.Click
+        OFDE.FileName = ""
+        If OFDE.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            IO.File.Copy(OFDE.FileName, DBPath & "\" & "ExceptTxt", True)
+            MsgBox(Msg16, MsgBoxStyle.OkOnly, Title)
+        End If
+    End Sub
+
+    Private Sub btnReRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReRead.Click
+        Button2_Click(sender, e)
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click, 終了XToolStripMenuItem.Click
+        Me.Close()
+    End Sub
+
     Private Sub Tab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tab.Click
         ReDraw()
         ' DispDataS is set after ReDraw, so anything ReDraw reads from it is still the previous
