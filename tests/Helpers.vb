@@ -111,8 +111,35 @@ Module Helpers
 
     Sub Click(ByVal Name As String)
         WaitUntil(Function() Windows().ContainsKey(Name))
-        Run("mousemove --window " & Windows()(Name) & " 5 5 click 1")
-        Thread.Sleep(500)
+        Dim Id As String = Nothing
+        If Windows().TryGetValue(Name, Id) Then
+            Run("mousemove --window " & Id & " 5 5 click 1")
+            WaitUntil(Function() Not Windows().ContainsValue(Id), 3)
+        End If
+        Thread.Sleep(300)
+    End Sub
+
+    ' Runs a handler of the program's own forms on the test thread while another thread answers
+    ' its windows: clicks the named ones in order, and for "file=TITLE=PATH" types PATH into the
+    ' file dialog TITLE.
+    Sub Answered(ByVal Handler As Action, ParamArray Steps() As String)
+        Dim Clicker As New Thread(Sub()
+                                      For Each StepText In Steps
+                                          Dim Parts() As String = StepText.Split("="c)
+                                          If Parts(0) = "file" Then
+                                              WaitUntil(Function() Windows().ContainsKey(Parts(1)))
+                                              Thread.Sleep(1000)
+                                              Run("type --delay 20 " & Parts(2))
+                                              Run("key Return")
+                                              WaitUntil(Function() Not Windows().ContainsKey(Parts(1)), 5)
+                                          Else
+                                              Click(StepText)
+                                          End If
+                                      Next
+                                  End Sub)
+        Clicker.Start()
+        Handler()
+        Clicker.Join()
     End Sub
 
     Sub TypeInto(ByVal Name As String, ByVal Text As String)
@@ -122,10 +149,11 @@ Module Helpers
     End Sub
 
     Function Run(ByVal Arguments As String) As String
-        Dim Info As New ProcessStartInfo("xdotool", Arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim Info As New ProcessStartInfo("xdotool", Arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         Info.EnvironmentVariables("LANG") = "C.UTF-8"
         Using Tool As Process = Process.Start(Info)
             Run = Tool.StandardOutput.ReadToEnd()
+            Tool.StandardError.ReadToEnd()
             Tool.WaitForExit()
         End Using
     End Function
