@@ -109,20 +109,22 @@ Module Helpers
         Return Found
     End Function
 
-    Sub Click(ByVal Name As String)
+    Function Click(ByVal Name As String) As Boolean
         WaitUntil(Function() Windows().ContainsKey(Name))
         Dim Id As String = Nothing
-        If Windows().TryGetValue(Name, Id) Then
+        Click = Windows().TryGetValue(Name, Id)
+        If Click Then
             Run("mousemove --window " & Id & " 5 5 click 1")
             WaitUntil(Function() Not Windows().ContainsValue(Id), 3)
         End If
         Thread.Sleep(300)
-    End Sub
+    End Function
 
     ' Runs a handler of the program's own forms on the test thread while another thread answers
     ' its windows: clicks the named ones in order, and for "file=TITLE=PATH" types PATH into the
     ' file dialog TITLE.
     Sub Answered(ByVal Handler As Action, ParamArray Steps() As String)
+        Dim Missed As New List(Of String)
         Dim Clicker As New Thread(Sub()
                                       For Each StepText In Steps
                                           Dim Parts() As String = StepText.Split("="c)
@@ -132,14 +134,15 @@ Module Helpers
                                               Run("type --delay 20 " & Parts(2))
                                               Run("key Return")
                                               WaitUntil(Function() Not Windows().ContainsKey(Parts(1)), 5)
-                                          Else
-                                              Click(StepText)
+                                          ElseIf Not Click(StepText) Then
+                                              Missed.Add(StepText)
                                           End If
                                       Next
                                   End Sub)
         Clicker.Start()
         Handler()
         Clicker.Join()
+        Xunit.Assert.Empty(Missed)
     End Sub
 
     Sub TypeInto(ByVal Name As String, ByVal Text As String)

@@ -1,0 +1,140 @@
+Imports System.IO
+Imports Xunit
+Imports prmConsole
+
+' The console's dialogs and menus, on a database the test fills.
+Public Class DialogTests
+    Private Shared Sub ConsoleDatabase(ParamArray Inserts() As String)
+        FreshDatabase()
+        For Each Insert In Inserts
+            Query(Insert)
+        Next
+        DBName = "prmDatabase"
+        DBPath = "/usr/share\ProcessRunningMonitor"
+    End Sub
+
+    Private Shared Function Chosen(ByVal Lines As String) As String
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "prmConsoleInput.txt")
+        File.WriteAllText(FileName, Lines)
+        Return FileName
+    End Function
+
+    <Fact>
+    Sub BusyoAddsRefusesAndDeletesSections()
+        ConsoleDatabase("INSERT INTO UserInfo (UserName, SectionCode, UserRealName) VALUES ('ann', 0, 'ann')")
+        Using Busyo As New frmBusyo
+            Busyo.Show()
+            Answered(Sub() Busyo.ButtonAdd.PerformClick(), "OK")
+            Busyo.txtName.Text = "総務"
+            Busyo.ButtonAdd.PerformClick()
+            Busyo.TVSection.SelectedNode = Busyo.TVSection.Nodes(0)
+            Busyo.txtName.Text = "経理"
+            Busyo.ButtonAdd.PerformClick()
+            Busyo.txtName.Text = "経理"
+            Answered(Sub() Busyo.ButtonAdd.PerformClick(), "OK")
+            Assert.Equal({"1|総務|0", "2|経理|1"}, Query("SELECT SectionID, SectionName, ParentSectionID FROM SectionInfo"))
+            Query("UPDATE UserInfo SET SectionCode = 2")
+            ' A section with sub-sections stays.
+            Busyo.TVSection.SelectedNode = Busyo.TVSection.Nodes(0)
+            Busyo.ButtonDelete.PerformClick()
+            Busyo.TVSection.SelectedNode = Busyo.TVSection.Nodes(0).Nodes(0)
+            Answered(Sub() Busyo.ButtonDelete.PerformClick(), "Yes")
+            Assert.Equal({"総務"}, Query("SELECT SectionName FROM SectionInfo"))
+            Assert.Equal({"0"}, Query("SELECT SectionCode FROM UserInfo"))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub MemberMovesUsersIntoASection()
+        ConsoleDatabase("INSERT INTO SectionInfo (SectionName, ParentSectionID) VALUES ('総務', 0)",
+                        "INSERT INTO UserInfo (UserName, SectionCode, UserRealName) VALUES ('ann', 0, 'Ann A'), ('bob', 0, 'Bob B')")
+        MemberEntryF = 1
+        Using Member As New frmMember
+            Member.Show()
+            Member.TVSection.SelectedNode = Member.TVSection.Nodes(0)
+            Member.lbFree.SelectedIndex = 1
+            Member.ButtonJoin.PerformClick()
+            Answered(Sub() Member.ButtonEntry.PerformClick(), "OK")
+        End Using
+        Assert.Equal({"ann|0", "bob|1"}, Query("SELECT UserName, SectionCode FROM UserInfo"))
+    End Sub
+
+    <Fact>
+    Sub NamesAreImportedFromCsvAndListed()
+        ConsoleDatabase("INSERT INTO UserInfo (UserName, SectionCode, UserRealName) VALUES ('ann', 0, 'ann')",
+                        "INSERT INTO MachineInfo (MachineName, SectionCode, MachineRealName) VALUES ('PC1', 0, 'PC1')",
+                        "INSERT INTO ProcessInfo VALUES ('calc', '未定義', 0, FALSE, NULL)")
+        Using Console As New frmConsole
+            Answered(Sub() Console.MenuUserRealName.PerformClick(), "file=ユーザ情報本名登録=" & Chosen("ann,Ann Abe" & vbLf & "zed,Nobody" & vbLf & "bob"), "OK")
+            Answered(Sub() Console.MenuMachineRealName.PerformClick(), "file=マシン管理名称登録=" & Chosen("PC1,Front desk"), "OK")
+            Answered(Sub() Console.プロセス名称登録PToolStripMenuItem.PerformClick(), "file=プロセス名称登録=" & Chosen("calc," & New String("x"c, 70)), "OK")
+        End Using
+        Assert.Equal({"Ann Abe"}, Query("SELECT UserRealName FROM UserInfo"))
+        Assert.Equal({"Front desk"}, Query("SELECT MachineRealName FROM MachineInfo"))
+        Assert.Equal({New String("x"c, 64)}, Query("SELECT ProcessRealName FROM ProcessInfo"))
+        ListSw = True
+        Using List As New frmList
+            List.Show()
+            Assert.Equal({"ann", "", "Ann Abe"}, List.DGV.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(Cell) Cell.Value))
+        End Using
+        Using List As New frmProcessList
+            List.Show()
+            Assert.Equal({"calc", New String("x"c, 64)}, List.DGV.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(Cell) Cell.Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub ExclusionFileIsWrittenForTheRetriever()
+        ConsoleDatabase()
+        File.Delete(Path.Combine(DataPath, "ExceptTxt"))
+        Using Console As New frmConsole
+            Answered(Sub() Console.監視対象除外プロセス登録EToolStripMenuItem.PerformClick(), "file=Open=" & Chosen("notepad" & vbLf & "calc"), "OK")
+        End Using
+        Assert.Equal({"notepad", "calc"}, File.ReadAllLines(Path.Combine(DataPath, "ExceptTxt")))
+        File.Delete(Path.Combine(DataPath, "ExceptTxt"))
+    End Sub
+
+    <Fact>
+    Sub DeleteRemovesRowsBeforeTheMonth()
+        ConsoleDatabase("INSERT INTO AccessInfo (JobID, dbDateTime) VALUES ('old', '2026-10-31 23:59:59'), ('new', '2026-11-01 00:00:00')")
+        Using Delete As New frmDelete
+            Delete.Show()
+            Delete.nudYear.Value = 2026
+            Delete.nudMonth.Value = 11
+            Answered(Sub() Delete.ButtonDelete.PerformClick(), "Yes")
+        End Using
+        Assert.Equal({"new"}, Query("SELECT JobID FROM AccessInfo"))
+    End Sub
+
+    <Fact>
+    Sub TimerSettingsAndWarningCountAreCheckedAndSaved()
+        ResetSettings(ServerKey)
+        Using Timer As New frmTimerSetting
+            Timer.Show()
+            Assert.Equal({"3", "2", "12"}, {Timer.txtTime.Text, Timer.txtDay.Text, Timer.txtMonth.Text})
+            For Each Wrong In {"24", "x"}
+                Timer.txtTime.Text = Wrong
+                Answered(Sub() Timer.ButtonSet.PerformClick(), "OK")
+            Next
+            Timer.txtTime.Text = "5"
+            Timer.txtDay.Text = "0"
+            Timer.txtMonth.Text = "6"
+            Answered(Sub() Timer.ButtonSet.PerformClick(), "OK")
+        End Using
+        Assert.Equal({"5", "0", "6"}, {"RegTimerTime", "RegTimerDay", "RegTimerMonth"}.Select(Function(Name) Setting(ServerKey, Name)))
+
+        ResetSettings("Software\ProcessRunningMonitor\Console")
+        WarningCount = 10000
+        Using Wno As New frmWno
+            Wno.Show()
+            For Each Wrong In {"0", "1.5"}
+                Wno.txtCount.Text = Wrong
+                Answered(Sub() Wno.ButtonSet.PerformClick(), "OK")
+            Next
+            Wno.txtCount.Text = "500"
+            Answered(Sub() Wno.ButtonSet.PerformClick(), "OK")
+        End Using
+        Assert.Equal("500", Setting("Software\ProcessRunningMonitor\Console", "WarningCount"))
+        Assert.Equal(500, WarningCount)
+    End Sub
+End Class
