@@ -130,10 +130,15 @@ Module Helpers
                                           Dim Parts() As String = StepText.Split("="c)
                                           If Parts(0) = "file" Then
                                               WaitUntil(Function() Windows().ContainsKey(Parts(1)))
-                                              Thread.Sleep(1000)
-                                              Run("type --delay 20 " & Parts(2))
-                                              Run("key Return")
-                                              WaitUntil(Function() Not Windows().ContainsKey(Parts(1)), 5)
+                                              For Attempt As Integer = 1 To 5
+                                                  ' Keys go to the window under the pointer.
+                                                  Run("mousemove --window " & Windows()(Parts(1)) & " 10 10")
+                                                  Thread.Sleep(1000)
+                                                  Run("key End " & String.Join(" ", Enumerable.Repeat("BackSpace", 80)))
+                                                  Run("type --delay 20 " & Parts(2))
+                                                  Run("key Return")
+                                                  If WaitUntil(Function() Not Windows().ContainsKey(Parts(1)), 4) Then Exit For
+                                              Next
                                           ElseIf Not Click(StepText) Then
                                               Missed.Add(StepText)
                                           End If
