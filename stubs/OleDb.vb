@@ -15,8 +15,7 @@ Namespace Global.System.Data.OleDb
 
         ' Like Jet, a missing database file is an error: no database is created here.
         Public Sub Open()
-            Dim Source As Match = Regex.Match(ConnectionString, "Data Source=([^;]*)", RegexOptions.IgnoreCase)
-            Dim DBFile As String = Source.Groups(1).Value.Trim().Replace("\", "/")
+            Dim DBFile As String = DataSource(ConnectionString)
             If Not File.Exists(DBFile) Then
                 Throw New FileNotFoundException("Could not find file '" & DBFile & "'.")
             End If
@@ -27,6 +26,11 @@ Namespace Global.System.Data.OleDb
                 Pragma.ExecuteNonQuery()
             End Using
         End Sub
+
+        ' The file that a connection string's Data Source names, with '\' mapped to '/'.
+        Friend Shared Function DataSource(ByVal Connection As String) As String
+            Return Regex.Match(Connection, "Data Source=([^;]*)", RegexOptions.IgnoreCase).Groups(1).Value.Trim().Replace("\", "/")
+        End Function
 
         Public Sub Close()
             If Connection IsNot Nothing Then
@@ -66,10 +70,10 @@ Namespace Global.System.Data.OleDb
         Friend Shared Function JetToSqlite(ByVal SqlText As String) As String
             SqlText = Regex.Replace(SqlText, "#([^#']+)#",
                 Function(m) "'" & SqliteDate(DateTime.Parse(m.Groups(1).Value)) & "'")
+            Dim Culture As DateTimeFormatInfo = DateTimeFormatInfo.CurrentInfo
+            Dim Formats() As String = {Culture.ShortDatePattern & " " & Culture.LongTimePattern, Culture.ShortDatePattern}
             Return Regex.Replace(SqlText, "'((?:[^']|'')*)'",
                 Function(m)
-                    Dim Culture As DateTimeFormatInfo = DateTimeFormatInfo.CurrentInfo
-                    Dim Formats() As String = {Culture.ShortDatePattern & " " & Culture.LongTimePattern, Culture.ShortDatePattern}
                     Dim Value As DateTime
                     If DateTime.TryParseExact(m.Groups(1).Value, Formats, Culture, DateTimeStyles.None, Value) Then
                         Return "'" & SqliteDate(Value) & "'"

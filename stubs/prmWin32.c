@@ -162,7 +162,19 @@ int ShellExecuteA(int hwnd, const char *operation, const char *file, const char 
     return failed ? 2 : 33;
 }
 
-static ssize_t (*real_readlink)(const char *, char *, size_t);
+static int is_exe(const char *arg)
+{
+    size_t n = strlen(arg);
+    return n > 4 && strcasecmp(arg + n - 4, ".exe") == 0;
+}
+
+static ssize_t real_readlink(const char *path, char *buffer, size_t size)
+{
+    static ssize_t (*next)(const char *, char *, size_t);
+    if (next == NULL)
+        next = (ssize_t (*)(const char *, char *, size_t))dlsym(RTLD_NEXT, "readlink");
+    return next(path, buffer, size);
+}
 
 ssize_t readlink(const char *path, char *buffer, size_t size)
 {
@@ -171,8 +183,6 @@ ssize_t readlink(const char *path, char *buffer, size_t size)
     size_t n = strlen(path), len;
     int pid;
 
-    if (real_readlink == NULL)
-        real_readlink = (ssize_t (*)(const char *, char *, size_t))dlsym(RTLD_NEXT, "readlink");
     if (sscanf(path, "/proc/%d/exe", &pid) != 1 || pid == getpid() || strcmp(path + n - 4, "/exe") != 0)
         return real_readlink(path, buffer, size);
     snprintf(cmdline, sizeof cmdline, "/proc/%d/cmdline", pid);
@@ -182,8 +192,7 @@ ssize_t readlink(const char *path, char *buffer, size_t size)
         cmdline[len] = '\0';
         /* The first argument that names an .exe is the program that the runtime runs. */
         for (arg = cmdline; arg < cmdline + len; arg += strlen(arg) + 1) {
-            n = strlen(arg);
-            if (n > 4 && strcasecmp(arg + n - 4, ".exe") == 0) {
+            if (is_exe(arg)) {
                 name = map_path(arg);
                 n = strlen(name) < size ? strlen(name) : size;
                 memcpy(buffer, name, n);
@@ -197,9 +206,8 @@ ssize_t readlink(const char *path, char *buffer, size_t size)
 
 static int names_exe(char *const argv[])
 {
-    size_t n;
     for (; *argv != NULL; argv++)
-        if ((n = strlen(*argv)) > 4 && strcasecmp(*argv + n - 4, ".exe") == 0)
+        if (is_exe(*argv))
             return 1;
     return 0;
 }
@@ -214,8 +222,6 @@ int execve(const char *file, char *const argv[], char *const envp[])
 
     if (real_execve == NULL)
         real_execve = (int (*)(const char *, char *const[], char *const[]))dlsym(RTLD_NEXT, "execve");
-    if (real_readlink == NULL)
-        real_readlink = (ssize_t (*)(const char *, char *, size_t))dlsym(RTLD_NEXT, "readlink");
     n = real_readlink("/proc/self/exe", self, sizeof self - 1);
     self[n > 0 ? n : 0] = '\0';
     if (strstr(self, "/mono") != NULL && names_exe(argv)) {

@@ -95,9 +95,11 @@ Partial Public Class frmConsole
         Dim i As Integer
         Dim TabNo As Integer = Tab.SelectedIndex + 1
 
+        '検索の開始（プログラム名は検索ごとに1回読む）
         If AccessInfoTblCount = 0 Then
             StopFlag = False
             WarningAsked = False
+            ProcessInfoGet()
         End If
         If Not StopFlag Then
             If DBFunctionPrm.DBOpen(DBFunctionPrm.cn1, ServerData.DBName, ServerData.DBPath, SQLOKSw) = False Then
@@ -130,7 +132,6 @@ Partial Public Class frmConsole
         TBLSort(0)
 
         '表示（日時、ユーザ、マシン、プロセス、プログラム名）
-        ProcessInfoGet()
         Dim DGV As DataGridView = {dgvIchiran, dgvUser, dgvMachine, dgvFile, dgvProgram, dgvOther}(TabNo - 1)
         DGV.Rows.Clear()
         For i = 1 To AccessInfoTblCount
