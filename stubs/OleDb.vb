@@ -1,9 +1,12 @@
 ' Stand-in for System.Data.OleDb with the Jet engine (Provider=Microsoft.Jet.OLEDB.4.0), which
 ' Mono can't provide: the same class names, with only the members that the programs call, handing
 ' the work on to SQLite through Mono.Data.Sqlite. The database file is the one the connection
-' string's Data Source names; the provider and the password are not used.
+' string's Data Source names; the provider and the password are not used. As Jet does, an open
+' connection holds its file in shared use (flock LOCK_SH through libc), so the preloaded
+' stubs/prmWin32.c refuses to overwrite it meanwhile, and Open waits while the file is overwritten.
 Imports System.Globalization
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
@@ -12,6 +15,11 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbConnection
         Public Property ConnectionString As String = ""
         Friend Connection As SqliteConnection
+        Private Held As FileStream
+
+        <DllImport("libc", SetLastError:=True)>
+        Private Shared Function flock(ByVal Descriptor As Integer, ByVal Operation As Integer) As Integer
+        End Function
 
         ' Like Jet, a missing database file is an error: no database is created here.
         Public Sub Open()
@@ -19,6 +27,10 @@ Namespace Global.System.Data.OleDb
             If Not File.Exists(DBFile) Then
                 Throw New FileNotFoundException("Could not find file '" & DBFile & "'.")
             End If
+            Held = New FileStream(DBFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            Const LOCK_SH As Integer = 1, EINTR As Integer = 4
+            Do While flock(Held.SafeFileHandle.DangerousGetHandle().ToInt32(), LOCK_SH) <> 0 AndAlso Marshal.GetLastWin32Error() = EINTR
+            Loop
             Connection = New SqliteConnection("Data Source=" & DBFile & ";Version=3")
             Connection.Open()
             ' The server programs and the console share the file: wait on a lock instead of failing.
@@ -36,6 +48,10 @@ Namespace Global.System.Data.OleDb
             If Connection IsNot Nothing Then
                 Connection.Close()
                 Connection = Nothing
+            End If
+            If Held IsNot Nothing Then
+                Held.Close()
+                Held = Nothing
             End If
         End Sub
     End Class

@@ -7,12 +7,25 @@
  * process after the file that /proc/<pid>/exe links to, which is the Mono runtime for every
  * program; here that link reads as the program's .exe, as Windows names it. Mono names the
  * programs that it starts itself after the runtime as long as they run, so a program that a
- * Mono program starts is started from a child that waits for it (execve below). */
+ * Mono program starts is started from a child that waits for it (execve below). The waiting
+ * process is a copy of its starter: it names itself WAITER (its comm), and the lookup leaves
+ * such a process the runtime's name, so it counts as no program.
+ *
+ * Windows refuses to overwrite (File.Copy) a file that another handle holds open, as Jet holds
+ * the database; Mono does not. Here an open for overwrite (O_TRUNC) of a regular file that
+ * another descriptor holds with flock (the OleDb stand-in holds its database so) fails with
+ * EACCES, as a sharing violation; otherwise the file is truncated and held exclusively until
+ * that descriptor is closed (open below). */
 #define _GNU_SOURCE
 #include <dlfcn.h>
 #include <errno.h>
+#include <fcntl.h>
 #include <signal.h>
 #include <spawn.h>
+#include <stdarg.h>
+#include <sys/file.h>
+#include <sys/prctl.h>
+#include <sys/stat.h>
 #include <sys/wait.h>
 #include <unistd.h>
 #include <stdio.h>
@@ -20,6 +33,7 @@
 #include <string.h>
 
 #define LINE_MAX_LEN 4096
+#define WAITER "prmWin32-wait"
 
 /* The programs name files with '\', as Windows does; MONO_IOMAP=all maps them for managed
  * code only, so the same mapping is made here. */
@@ -185,6 +199,13 @@ ssize_t readlink(const char *path, char *buffer, size_t size)
 
     if (sscanf(path, "/proc/%d/exe", &pid) != 1 || pid == getpid() || strcmp(path + n - 4, "/exe") != 0)
         return real_readlink(path, buffer, size);
+    snprintf(cmdline, sizeof cmdline, "/proc/%d/comm", pid);
+    if ((f = fopen(cmdline, "r")) != NULL) {
+        len = fread(cmdline, 1, sizeof cmdline - 1, f);
+        fclose(f);
+        if (len == strlen(WAITER) + 1 && strncmp(cmdline, WAITER, len - 1) == 0)
+            return real_readlink(path, buffer, size);
+    }
     snprintf(cmdline, sizeof cmdline, "/proc/%d/cmdline", pid);
     if ((f = fopen(cmdline, "r")) != NULL) {
         len = fread(cmdline, 1, sizeof cmdline - 1, f);
@@ -227,10 +248,42 @@ int execve(const char *file, char *const argv[], char *const envp[])
     if (strstr(self, "/mono") != NULL && names_exe(argv)) {
         signal(SIGCHLD, SIG_DFL);
         if ((child = fork()) > 0) {
+            prctl(PR_SET_NAME, WAITER);
             while (waitpid(child, &status, 0) < 0 && errno == EINTR)
                 ;
             _exit(WIFEXITED(status) ? WEXITSTATUS(status) : 1);
         }
     }
     return real_execve(file, argv, envp);
+}
+
+int open(const char *path, int flags, ...)
+{
+    static int (*real_open)(const char *, int, ...);
+    mode_t mode = 0;
+    struct stat st;
+    va_list args;
+    int fd;
+
+    if (real_open == NULL)
+        real_open = (int (*)(const char *, int, ...))dlsym(RTLD_NEXT, "open");
+    if ((flags & O_CREAT) || (flags & O_TMPFILE) == O_TMPFILE) {
+        va_start(args, flags);
+        mode = va_arg(args, mode_t);
+        va_end(args);
+    }
+    if (!(flags & O_TRUNC))
+        return real_open(path, flags, mode);
+    if ((fd = real_open(path, flags & ~O_TRUNC, mode)) < 0 || fstat(fd, &st) < 0 || !S_ISREG(st.st_mode))
+        return fd;
+    if (flock(fd, LOCK_EX | LOCK_NB) < 0 && errno == EWOULDBLOCK) {
+        close(fd);
+        errno = EACCES;
+        return -1;
+    }
+    if (ftruncate(fd, 0) < 0) {
+        close(fd);
+        return -1;
+    }
+    return fd;
 }

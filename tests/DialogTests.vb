@@ -42,6 +42,13 @@ Public Class DialogTests
             Assert.Equal({"総務"}, Query("SELECT SectionName FROM SectionInfo"))
             Assert.Equal({"0"}, Query("SELECT SectionCode FROM UserInfo"))
         End Using
+        ' Opened again on a database that holds a section, 追加 with no node clicked adds at the top.
+        Using Busyo As New frmBusyo
+            Busyo.Show()
+            Busyo.txtName.Text = "人事"
+            Busyo.ButtonAdd.PerformClick()
+        End Using
+        Assert.Equal({"総務|0", "人事|0"}, Query("SELECT SectionName, ParentSectionID FROM SectionInfo"))
     End Sub
 
     <Fact>
@@ -63,15 +70,15 @@ Public Class DialogTests
     Sub NamesAreImportedFromCsvAndListed()
         ConsoleDatabase("INSERT INTO UserInfo (UserName, SectionCode, UserRealName) VALUES ('ann', 0, 'ann')",
                         "INSERT INTO MachineInfo (MachineName, SectionCode, MachineRealName) VALUES ('PC1', 0, 'PC1')",
-                        "INSERT INTO ProcessInfo VALUES ('calc', '未定義', 0, FALSE, NULL)")
+                        "INSERT INTO ProcessInfo VALUES ('calc', '未定義', 0, FALSE, NULL), ('winword', '未定義', 0, FALSE, NULL)")
         Using Console As New frmConsole
             Answered(Sub() Console.MenuUserRealName.PerformClick(), "file=ユーザ情報本名登録=" & Chosen("ann,Ann Abe" & vbLf & "zed,Nobody" & vbLf & "bob"), "OK")
             Answered(Sub() Console.MenuMachineRealName.PerformClick(), "file=マシン管理名称登録=" & Chosen("PC1,Front desk"), "OK")
-            Answered(Sub() Console.プロセス名称登録PToolStripMenuItem.PerformClick(), "file=プロセス名称登録=" & Chosen("calc," & New String("x"c, 70)), "OK")
+            Answered(Sub() Console.プロセス名称登録PToolStripMenuItem.PerformClick(), "file=プロセス名称登録=" & Chosen("calc," & New String("x"c, 70) & vbLf & vbLf & "notepad" & vbLf & "winword,Word"), "OK")
         End Using
         Assert.Equal({"Ann Abe"}, Query("SELECT UserRealName FROM UserInfo"))
         Assert.Equal({"Front desk"}, Query("SELECT MachineRealName FROM MachineInfo"))
-        Assert.Equal({New String("x"c, 64)}, Query("SELECT ProcessRealName FROM ProcessInfo"))
+        Assert.Equal({New String("x"c, 64), "Word"}, Query("SELECT ProcessRealName FROM ProcessInfo ORDER BY ProcessName"))
         ListSw = True
         Using List As New frmList
             List.Show()

@@ -52,18 +52,71 @@ Public Class ServerTests
     End Sub
 
     <Fact>
-    Sub CleanUpDeletesOldRowsAndCompacts()
-        EndAll("prmOldDataCleanUp")
-        FreshDatabase()
-        Query("INSERT INTO AccessInfo (JobID, dbDateTime) VALUES ('old', datetime('now', 'localtime', '-13 months')), ('new', datetime('now', 'localtime', '-11 months'))")
-        ResetSettings(ServerKey, "RegTimerTime=" & Now.Hour, "RegTimerDay=0")
+    Sub RetrieverStartsAgainAfterACrash()
+        Dim Port As Integer = StartRetriever()
         Try
-            Start("prmOldDataCleanUp")
-            Assert.True(WaitUntil(Function() Setting(ServerKey, "CleanUpworking") = "0"))
-            Assert.Equal({"new"}, Query("SELECT JobID FROM AccessInfo"))
-            Assert.False(File.Exists(Path.Combine(DataPath, "Compact_prmDatabase.prm")))
+            Assert.True(WaitUntil(Function() Process.GetProcessesByName("prmOldDataCleanUp").Length = 1))
+            ' The process that waits for the prmOldDataCleanUp it started is no second prmRetriever.
+            Assert.Single(Process.GetProcessesByName("prmRetriever"))
+            EndAll("prmRetriever")
+            Start("prmRetriever")
+            Assert.True(WaitUntil(Function() Listening(Port)))
+            Assert.Equal("OK", Send(Port, Record("1", Format(Now, ""), "ann", "PC1", "calc")))
+            Assert.Equal({"calc"}, Query("SELECT PRM FROM AccessInfo"))
+            Assert.Single(Process.GetProcessesByName("prmOldDataCleanUp"))
         Finally
-            EndAll("prmOldDataCleanUp")
+            EndAll("prmRetriever", "prmOldDataCleanUp")
+        End Try
+    End Sub
+
+    ' prmOldDataCleanUp started when its clean-up is due, on a database with old and new rows in
+    ' turn; it deletes the old ones and leaves a whole database.
+    Private Shared Sub DueCleanUp(ByVal Rows As Integer, ParamArray Settings() As String)
+        EndAll("prmOldDataCleanUp")
+        Query("WITH RECURSIVE N(I) AS (SELECT 1 UNION ALL SELECT I + 1 FROM N WHERE I < " & Rows & ") INSERT INTO AccessInfo (JobID, dbDateTime) " &
+              "SELECT iif(I % 2, 'old', 'new'), datetime('now', 'localtime', iif(I % 2, '-13', '-11') || ' months') FROM N")
+        ResetSettings(ServerKey, {"RegTimerTime=" & Now.Hour, "RegTimerDay=0"}.Concat(Settings).ToArray())
+        Start("prmOldDataCleanUp")
+        Assert.True(WaitUntil(Function() Setting(ServerKey, "CleanUpworking") = "0", 120))
+        Assert.Equal({"ok"}, Query("PRAGMA integrity_check"))
+        Assert.Empty(Query("SELECT JobID FROM AccessInfo WHERE JobID = 'old'"))
+    End Sub
+
+    <Fact>
+    Sub CleanUpDeletesOldRowsAndCompacts()
+        Dim Compact As String = Path.Combine(DataPath, "Compact_prmDatabase.prm")
+        FreshDatabase()
+        Try
+            DueCleanUp(2)
+            Assert.Equal({"new"}, Query("SELECT JobID FROM AccessInfo"))
+            Assert.False(File.Exists(Compact))
+
+            ' A connection held open, as the console holds it while it reads: the database is not
+            ' overwritten, the compaction ends in CompactDB's Catch and leaves its copy.
+            FreshDatabase()
+            Assert.True(prmConsole.DBFunctionPrmR.DBOpen(prmConsole.DBFunctionPrmR.cn1, "prmDatabase", DataPath, "1"))
+            Try
+                DueCleanUp(2)
+            Finally
+                prmConsole.DBFunctionPrmR.DBClose(prmConsole.DBFunctionPrmR.cn1, "2")
+            End Try
+            Assert.Equal({"new"}, Query("SELECT JobID FROM AccessInfo"))
+            Assert.True(File.Exists(Compact))
+
+            ' prmRetriever storing the records sent to it all through the clean-up.
+            Dim Port As Integer = StartRetriever()
+            Dim Sending As Boolean = True
+            Dim Sender As Task = Task.Run(Sub()
+                                              Do While Sending
+                                                  Send(Port, Record("1", Format(Now, ""), "ann", "PC1", "calc"))
+                                              Loop
+                                          End Sub)
+            DueCleanUp(1000000, "PortNo=" & Port)
+            Sending = False
+            Sender.Wait()
+            Assert.Equal({"ok"}, Query("PRAGMA integrity_check"))
+        Finally
+            EndAll("prmRetriever", "prmOldDataCleanUp")
         End Try
     End Sub
 

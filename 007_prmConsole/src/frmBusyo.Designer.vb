@@ -33,7 +33,7 @@ Partial Class frmBusyo
         Me.TVSection.Size = New System.Drawing.Size(240, 306)
         Me.TVSection.HideSelection = False
         Me.TVSection.Name = "TVSection"
-        Me.TVSection.TabIndex = 0
+        Me.TVSection.TabIndex = 2
         '
         'Label1
         '
@@ -48,7 +48,7 @@ Partial Class frmBusyo
         Me.txtName.Location = New System.Drawing.Point(264, 33)
         Me.txtName.Size = New System.Drawing.Size(204, 19)
         Me.txtName.Name = "txtName"
-        Me.txtName.TabIndex = 2
+        Me.txtName.TabIndex = 0
         '
         'ButtonAdd
         '

@@ -380,7 +380,7 @@ Partial Public Class frmConsole
             Try
                 Do Until EOF(FNo)
                     bufDec = Split(LineInput(FNo), ",")
-                    If bufDec.Length >= 2 AndAlso bufDec(0) <> "" And bufDec(1) <> "" Then
+                    If bufDec.Length >= 2 AndAlso bufDec(0) <> "" AndAlso bufDec(1) <> "" Then
                         If LenB(bufDec(1)) > 64 Then
                             bufDec(1) = MidB(bufDec(1), 1, 64)
                         End If
