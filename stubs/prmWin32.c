@@ -190,36 +190,41 @@ static ssize_t real_readlink(const char *path, char *buffer, size_t size)
     return next(path, buffer, size);
 }
 
+/* Reads /proc/<pid>/<name> into the buffer, NUL-terminated; its length, 0 when unreadable. */
+static size_t read_proc(int pid, const char *name, char *buffer, size_t size)
+{
+    FILE *f;
+    size_t len = 0;
+
+    snprintf(buffer, size, "/proc/%d/%s", pid, name);
+    if ((f = fopen(buffer, "r")) != NULL) {
+        len = fread(buffer, 1, size - 1, f);
+        fclose(f);
+    }
+    buffer[len] = '\0';
+    return len;
+}
+
 ssize_t readlink(const char *path, char *buffer, size_t size)
 {
     char cmdline[LINE_MAX_LEN], *arg, *name;
-    FILE *f;
     size_t n = strlen(path), len;
     int pid;
 
     if (sscanf(path, "/proc/%d/exe", &pid) != 1 || pid == getpid() || strcmp(path + n - 4, "/exe") != 0)
         return real_readlink(path, buffer, size);
-    snprintf(cmdline, sizeof cmdline, "/proc/%d/comm", pid);
-    if ((f = fopen(cmdline, "r")) != NULL) {
-        len = fread(cmdline, 1, sizeof cmdline - 1, f);
-        fclose(f);
-        if (len == strlen(WAITER) + 1 && strncmp(cmdline, WAITER, len - 1) == 0)
-            return real_readlink(path, buffer, size);
-    }
-    snprintf(cmdline, sizeof cmdline, "/proc/%d/cmdline", pid);
-    if ((f = fopen(cmdline, "r")) != NULL) {
-        len = fread(cmdline, 1, sizeof cmdline - 1, f);
-        fclose(f);
-        cmdline[len] = '\0';
-        /* The first argument that names an .exe is the program that the runtime runs. */
-        for (arg = cmdline; arg < cmdline + len; arg += strlen(arg) + 1) {
-            if (is_exe(arg)) {
-                name = map_path(arg);
-                n = strlen(name) < size ? strlen(name) : size;
-                memcpy(buffer, name, n);
-                free(name);
-                return (ssize_t)n;
-            }
+    read_proc(pid, "comm", cmdline, sizeof cmdline);
+    if (strcmp(cmdline, WAITER "\n") == 0)
+        return real_readlink(path, buffer, size);
+    len = read_proc(pid, "cmdline", cmdline, sizeof cmdline);
+    /* The first argument that names an .exe is the program that the runtime runs. */
+    for (arg = cmdline; arg < cmdline + len; arg += strlen(arg) + 1) {
+        if (is_exe(arg)) {
+            name = map_path(arg);
+            n = strlen(name) < size ? strlen(name) : size;
+            memcpy(buffer, name, n);
+            free(name);
+            return (ssize_t)n;
         }
     }
     return real_readlink(path, buffer, size);
