@@ -69,15 +69,16 @@ Public Class DialogTests
     <Fact>
     Sub NamesAreImportedFromCsvAndListed()
         ConsoleDatabase("INSERT INTO UserInfo (UserName, SectionCode, UserRealName) VALUES ('ann', 0, 'ann')",
-                        "INSERT INTO MachineInfo (MachineName, SectionCode, MachineRealName) VALUES ('PC1', 0, 'PC1')",
+                        "INSERT INTO MachineInfo (MachineName, SectionCode, MachineRealName) VALUES ('PC1', 0, 'PC1'), ('PC2', 0, 'PC2')",
                         "INSERT INTO ProcessInfo VALUES ('calc', '未定義', 0, FALSE, NULL), ('winword', '未定義', 0, FALSE, NULL)")
         Using Console As New frmConsole
             Answered(Sub() Console.MenuUserRealName.PerformClick(), "file=ユーザ情報本名登録=" & Chosen("ann,Ann Abe" & vbLf & "zed,Nobody" & vbLf & "bob"), "OK")
-            Answered(Sub() Console.MenuMachineRealName.PerformClick(), "file=マシン管理名称登録=" & Chosen("PC1,Front desk"), "OK")
+            Answered(Sub() Console.MenuMachineRealName.PerformClick(), "file=マシン管理名称登録=" & Chosen("PC1,Front desk" & vbLf & "PC2,A" & New String("あ"c, 32)), "OK")
             Answered(Sub() Console.プロセス名称登録PToolStripMenuItem.PerformClick(), "file=プロセス名称登録=" & Chosen("calc," & New String("x"c, 70) & vbLf & vbLf & "notepad" & vbLf & "winword,Word"), "OK")
         End Using
         Assert.Equal({"Ann Abe"}, Query("SELECT UserRealName FROM UserInfo"))
-        Assert.Equal({"Front desk"}, Query("SELECT MachineRealName FROM MachineInfo"))
+        ' 65 bytes cut to 64: the double-byte character that the cut splits goes.
+        Assert.Equal({"Front desk", "A" & New String("あ"c, 31)}, Query("SELECT MachineRealName FROM MachineInfo ORDER BY MachineName"))
         Assert.Equal({New String("x"c, 64), "Word"}, Query("SELECT ProcessRealName FROM ProcessInfo ORDER BY ProcessName"))
         ListSw = True
         Using List As New frmList

@@ -92,12 +92,16 @@ Module Helpers
         Dim Port As Integer = FreePort()
         ResetSettings(ServerKey, "PortNo=" & Port)
         Start("prmRetriever")
-        WaitUntil(Function() Listening(Port))
+        Xunit.Assert.True(WaitUntil(Function() Listening(Port)))
         Return Port
     End Function
 
+    ' A socket in the LISTEN state (0A) on the port, in the kernel's tables (Mono's
+    ' GetActiveTcpListeners lists sockets in every state).
     Function Listening(ByVal Port As Integer) As Boolean
-        Return Net.NetworkInformation.IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpListeners().Any(Function(EndPoint) EndPoint.Port = Port)
+        Return {"/proc/net/tcp", "/proc/net/tcp6"}.SelectMany(Function(Table) File.ReadAllLines(Table).Skip(1)).
+            Select(Function(Line) Line.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).
+            Any(Function(Fields) Fields(1).EndsWith(":" & Port.ToString("X4")) AndAlso Fields(3) = "0A")
     End Function
 
     ' The X windows of the programs (forms, controls, message boxes), by their text, through xdotool.

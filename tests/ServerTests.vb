@@ -16,10 +16,12 @@ Public Class ServerTests
             Assert.Equal("OK", Send(Port, Record("1", SentDate, "O'Brien", "PC1", "notepad")))
             Assert.Equal("OK", Send(Port, Record("1", SentDate, "O'Brien", "PC1", "notepad")))
             Assert.Equal("OK", Send(Port, Record("2", SentDate, "bob")))
-            Assert.Equal({"1|" & Sent & "|O'Brien|PC1|notepad", "1|" & Sent & "|O'Brien|PC1|notepad", "2|" & Sent & "|bob||"},
+            ' 33 bytes cut to the 32 of the column: the double-byte character that the cut splits goes.
+            Assert.Equal("OK", Send(Port, Record("2", SentDate, "A" & New String("あ"c, 16))))
+            Assert.Equal({"1|" & Sent & "|O'Brien|PC1|notepad", "1|" & Sent & "|O'Brien|PC1|notepad", "2|" & Sent & "|bob||", "2|" & Sent & "|A" & New String("あ"c, 15) & "||"},
                          Query("SELECT JobID, CAST(dbDateTime AS TEXT), UU, MM, PRM FROM AccessInfo"))
             Assert.Equal({"notepad|未定義"}, Query("SELECT ProcessName, ProcessRealName FROM ProcessInfo"))
-            Assert.Equal({"O'Brien", "bob"}, Query("SELECT UserName FROM UserInfo ORDER BY UserID"))
+            Assert.Equal({"O'Brien", "bob", "A" & New String("あ"c, 15)}, Query("SELECT UserName FROM UserInfo ORDER BY UserID"))
             Assert.Equal({"PC1"}, Query("SELECT MachineName FROM MachineInfo"))
         Finally
             EndAll("prmRetriever", "prmOldDataCleanUp")

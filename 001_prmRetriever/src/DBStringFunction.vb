@@ -14,10 +14,10 @@ Module DBStringFunction
         Dim Buffer(Length - 1) As Byte
         System.Array.Copy(Encode.GetBytes(str), Start - 1, Buffer, 0, Length)
         Dim result As String = Encode.GetString(Buffer)
-        Dim check As Integer = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(result) - Start + 1
         If Asc(Right(result, 1)) = 0 Then
-            Return result.Substring(0, result.Length - 1)
+            result = result.Substring(0, result.Length - 1)
         End If
+        Dim check As Integer = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(result) - Start + 1
         If Length = check - 1 Then
             Return result.Substring(0, result.Length - 1)
         End If

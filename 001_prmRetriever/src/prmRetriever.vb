@@ -383,11 +383,14 @@ Module prmRetriever
         Dim y As Process
         Dim ProcessFound As Boolean = False
         For Each y In CheckProcess
-            If y.ProcessName = Mid(myName, 1, ExeLength - 4) Then
-                ProcessID = y.Id
-                ProcessFound = True
-                Exit For
-            End If
+            Try
+                If y.ProcessName = Mid(myName, 1, ExeLength - 4) Then
+                    ProcessID = y.Id
+                    ProcessFound = True
+                    Exit For
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
         Return ProcessFound
     End Function

@@ -63,11 +63,14 @@ Public Class frmEndReq
         ProcessAliveCheck = False
 
         For Each p In ps
-            If p.ProcessName = Mid(myName, 1, ExeLength - 4) Then
-                ProcessID = p.Id
-                ProcessAliveCheck = True
-                Exit For
-            End If
+            Try
+                If p.ProcessName = Mid(myName, 1, ExeLength - 4) Then
+                    ProcessID = p.Id
+                    ProcessAliveCheck = True
+                    Exit For
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
     End Function
 

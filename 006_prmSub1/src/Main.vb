@@ -276,11 +276,14 @@ Module prmSub1
 
         ProcessAliveCheck = False
         For Each p In pList
-            If p.ProcessName = Mid(myName, 1, ExeLength - 4) Then
-                ProcessID = p.Id
-                ProcessAliveCheck = True
-                Exit For
-            End If
+            Try
+                If p.ProcessName = Mid(myName, 1, ExeLength - 4) Then
+                    ProcessID = p.Id
+                    ProcessAliveCheck = True
+                    Exit For
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
     End Function
 
@@ -332,12 +335,12 @@ labelname:
         Array.Copy(sjisEnc.GetBytes(str), Start - 1, sjisByts, 0, Length)
 
         wStr = sjisEnc.GetString(sjisByts)
+        If Asc(Right(wStr, 1)) = 0 Then
+            wStr = wStr.Substring(0, wStr.Length - 1)
+        End If
         cLength = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(wStr) - Start + 1
 
-        If Asc(Right(wStr, 1)) = 0 Then
-            Return wStr.Substring(0, wStr.Length - 1)
-
-        ElseIf Length = cLength - 1 Then
+        If Length = cLength - 1 Then
             Return wStr.Substring(0, wStr.Length - 1)
         Else
             Return wStr
