@@ -34,6 +34,7 @@
 
 #define LINE_MAX_LEN 4096
 #define WAITER "prmWin32-wait"
+#define STARTING "prmWin32-start"
 
 /* The programs name files with '\', as Windows does; MONO_IOMAP=all maps them for managed
  * code only, so the same mapping is made here. */
@@ -207,16 +208,24 @@ static size_t read_proc(int pid, const char *name, char *buffer, size_t size)
 
 ssize_t readlink(const char *path, char *buffer, size_t size)
 {
-    char cmdline[LINE_MAX_LEN], *arg, *name;
+    char comm[64], cmdline[LINE_MAX_LEN], *arg, *name;
     size_t n = strlen(path), len;
-    int pid;
+    int pid, tries;
 
     if (sscanf(path, "/proc/%d/exe", &pid) != 1 || pid == getpid() || strcmp(path + n - 4, "/exe") != 0)
         return real_readlink(path, buffer, size);
-    read_proc(pid, "comm", cmdline, sizeof cmdline);
-    if (strcmp(cmdline, WAITER "\n") == 0)
+    /* Mono goes on naming a process after the first name that it read for it, so a program that
+     * is being started (STARTING, until its execve) or is in its execve (no command line yet)
+     * is read once it runs. */
+    for (tries = 0; tries < 1000; tries++) {
+        read_proc(pid, "comm", comm, sizeof comm);
+        len = read_proc(pid, "cmdline", cmdline, sizeof cmdline);
+        if ((len > 0 && strcmp(comm, STARTING "\n") != 0) || real_readlink(path, buffer, size) < 0)
+            break;
+        usleep(1000);
+    }
+    if (strcmp(comm, WAITER "\n") == 0)
         return real_readlink(path, buffer, size);
-    len = read_proc(pid, "cmdline", cmdline, sizeof cmdline);
     /* The first argument that names an .exe is the program that the runtime runs. */
     for (arg = cmdline; arg < cmdline + len; arg += strlen(arg) + 1) {
         if (is_exe(arg)) {
@@ -252,6 +261,7 @@ int execve(const char *file, char *const argv[], char *const envp[])
     self[n > 0 ? n : 0] = '\0';
     if (strstr(self, "/mono") != NULL && names_exe(argv)) {
         signal(SIGCHLD, SIG_DFL);
+        prctl(PR_SET_NAME, STARTING);
         if ((child = fork()) > 0) {
             prctl(PR_SET_NAME, WAITER);
             while (waitpid(child, &status, 0) < 0 && errno == EINTR)

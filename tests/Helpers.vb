@@ -19,13 +19,15 @@ Module Helpers
         Return Process.Start(Info)
     End Function
 
+    ' WaitForExit returns at once under Mono for a program that is not the caller's own child, so
+    ' EndAll waits until no named program is found.
     Sub EndAll(ParamArray Programs() As String)
         For Each Program In Programs
             For Each Running In Process.GetProcessesByName(Program)
                 Running.Kill()
-                Running.WaitForExit()
             Next
         Next
+        Xunit.Assert.True(WaitUntil(Function() Programs.All(Function(Program) Process.GetProcessesByName(Program).Length = 0)))
     End Sub
 
     Function WaitUntil(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 20) As Boolean
