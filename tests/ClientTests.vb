@@ -43,7 +43,7 @@ Public Class ClientTests
     Sub ClientInitChecksAndSavesTheSettings()
         ResetSettings(ClientKey)
         Dim Ini As String = File.ReadAllText(Path.Combine(Root, "005_prmClientInit/src/prmClientInit.ini"))
-        File.WriteAllText(Path.Combine(DataPath, "Client/prmClientInit.ini"), Ini.Replace("SendIntvl=30", "SendIntvl=45"))
+        File.WriteAllText(Path.Combine(DataPath, "Client/prmClientInit.ini"), Ini.Replace("SendIntvl=30", "SendIntvl=45").Replace("WatchFirst=0", ""))
         Dim Init As Process = Start("prmClientInit")
         Try
             For Each Wrong In {"", "x1", "0"}

@@ -100,12 +100,14 @@ Public Class ConsoleTests
     <Fact>
     Sub PreviewAndTextOutputHoldTheSearchedRows()
         Dim Output As String = Path.Combine(Path.GetTempPath(), "prmConsoleOutput.txt")
-        File.Delete(Output)
+        File.WriteAllText(Output, "an earlier output" & vbCrLf)
         Using Console As frmConsole = StartConsole()
             Search(Console, 5)
             Answered(Sub() Console.プレビューZToolStripMenuItem.PerformClick(), "閉じる")
             Assert.StartsWith("その他" & vbCrLf & vbCrLf & "　　集計期間：2026年11月　～　2026年12月" & vbCrLf, PrintData)
             Assert.Contains("notepad", PrintData)
+            ' The file is replaced, as if its overwrite were confirmed.
+            Console.SFD.OverwritePrompt = False
             Answered(Sub() Console.CSV出力VToolStripMenuItem.PerformClick(), "file=名前を付けて保存=" & Output)
             Dim Lines() As String = File.ReadAllLines(Output)
             Assert.Equal("その他", Lines(0))

@@ -67,6 +67,44 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Sub AssignDialogsTakeOnlyTheCurrentChoice()
+        ConsoleDatabase("INSERT INTO SectionInfo (SectionName, ParentSectionID) VALUES ('総務', 0), ('経理', 0)",
+                        "INSERT INTO UserInfo (UserName, SectionCode, UserRealName) VALUES ('ann', 1, 'ann')",
+                        "INSERT INTO MachineInfo (MachineName, SectionCode, MachineRealName) VALUES ('PC1', 1, 'PC1')")
+        OPFlag = False
+        ' 総務 holds ann and PC1, 経理 nothing: a section with no members keeps none from the one before.
+        For Each Kind In {2, 3}
+            For Each Node In {0, 1}
+                For Each Assign As Form In {New frmUserAssign, New frmMachineAssign}
+                    Using Assign
+                        Assign.Show()
+                        Dim Part = Function(Name As String) CObj(Assign.Controls.Find(Name, True)(0))
+                        Part(If(Kind = 2, "RBSectionEach", "RBSectionAll")).Checked = True
+                        Part("TVSection").SelectedNode = Part("TVSection").Nodes(Node)
+                        Part("ButtonOK").PerformClick()
+                    End Using
+                Next
+                Assert.Equal({Kind, 1 - Node, Kind, 1 - Node}, {UserAssignKind, UserInfoCnt, MachineAssignKind, MachineInfoCnt})
+            Next
+        Next
+        ' A member chosen, then the list picked again from 経理: OK takes no member and the dialog stays open.
+        For Each Assign As Form In {New frmUserAssign, New frmMachineAssign}
+            Using Assign
+                Assign.Show()
+                Dim Part = Function(Name As String) CObj(Assign.Controls.Find(Name, True)(0))
+                Part("btnPick").PerformClick()
+                Part(If(TypeOf Assign Is frmUserAssign, "LBUser", "LBMachine")).SelectedIndex = 0
+                Part("RBPickSection").Checked = True
+                Part("TVSection").SelectedNode = Part("TVSection").Nodes(1)
+                Part("btnPick").PerformClick()
+                Part("ButtonOK").PerformClick()
+                Assert.True(Assign.Visible)
+            End Using
+        Next
+        Assert.Equal({3, 3}, {UserAssignKind, MachineAssignKind})
+    End Sub
+
+    <Fact>
     Sub NamesAreImportedFromCsvAndListed()
         ConsoleDatabase("INSERT INTO UserInfo (UserName, SectionCode, UserRealName) VALUES ('ann', 0, 'ann')",
                         "INSERT INTO MachineInfo (MachineName, SectionCode, MachineRealName) VALUES ('PC1', 0, 'PC1'), ('PC2', 0, 'PC2')",

@@ -77,14 +77,19 @@ Module Helpers
         Listener.Stop()
     End Function
 
-    ' Sends one record as a client does and returns the server's answer (it keeps the connection).
+    ' Sends one record as a client does and returns the server's answer.
     Function Send(ByVal Port As Integer, ByVal Record As String) As String
         Using Client As New Net.Sockets.TcpClient("127.0.0.1", Port)
-            Dim Bytes() As Byte = Text.Encoding.UTF8.GetBytes(Record)
-            Client.GetStream().Write(Bytes, 0, Bytes.Length)
-            Dim Answer(99) As Byte
-            Return Text.Encoding.UTF8.GetString(Answer, 0, Client.GetStream().Read(Answer, 0, Answer.Length))
+            Return Send(Client, Record)
         End Using
+    End Function
+
+    Function Send(ByVal Client As Net.Sockets.TcpClient, ByVal Record As String) As String
+        Dim Bytes() As Byte = Text.Encoding.UTF8.GetBytes(Record)
+        Client.ReceiveTimeout = 10000
+        Client.GetStream().Write(Bytes, 0, Bytes.Length)
+        Dim Answer(99) As Byte
+        Return Text.Encoding.UTF8.GetString(Answer, 0, Client.GetStream().Read(Answer, 0, Answer.Length))
     End Function
 
     ' prmRetriever started on a free port with a fresh database.

@@ -23,6 +23,15 @@ Public Class ServerTests
             Assert.Equal({"notepad|未定義"}, Query("SELECT ProcessName, ProcessRealName FROM ProcessInfo"))
             Assert.Equal({"O'Brien", "bob", "A" & New String("あ"c, 15)}, Query("SELECT UserName FROM UserInfo ORDER BY UserID"))
             Assert.Equal({"PC1"}, Query("SELECT MachineName FROM MachineInfo"))
+            ' Two clients connected at once are each answered, and each connection is closed after its answer.
+            Using Waiting As New Net.Sockets.TcpClient("127.0.0.1", Port)
+                Assert.Equal("OK", Send(Port, Record("1", SentDate, "bob", "PC1", "calc")))
+                Assert.Equal("OK", Send(Waiting, Record("1", SentDate, "ann", "PC1", "calc")))
+                Assert.Equal(0, Waiting.GetStream().Read(New Byte(0) {}, 0, 1))
+            End Using
+            ' A record that can't be stored is not answered OK.
+            File.Delete(DBFile)
+            Assert.Equal("NG", Send(Port, Record("1", SentDate, "bob", "PC1", "calc")))
         Finally
             EndAll("prmRetriever", "prmOldDataCleanUp")
         End Try
@@ -32,9 +41,14 @@ Public Class ServerTests
     Sub RetrieverSkipsExcludedProcesses()
         File.WriteAllLines(Path.Combine(DataPath, "ExceptTxt"), {"NotePad", "cmd"})
         Try
-            Dim Port As Integer = StartRetriever()
-            Assert.Equal("OK", Send(Port, Record("1", Format(Now, ""), "ann", "PC1", "notepad")))
-            Assert.Equal("OK", Send(Port, Record("1", Format(Now, ""), "ann", "PC1", "calc")))
+            ' With no port set, on the default port 49500.
+            EndAll("prmRetriever", "prmOldDataCleanUp")
+            FreshDatabase()
+            ResetSettings(ServerKey)
+            Start("prmRetriever")
+            Assert.True(WaitUntil(Function() Listening(49500)))
+            Assert.Equal("OK", Send(49500, Record("1", Format(Now, ""), "ann", "PC1", "notepad")))
+            Assert.Equal("OK", Send(49500, Record("1", Format(Now, ""), "ann", "PC1", "calc")))
             Assert.Equal({"calc"}, Query("SELECT PRM FROM AccessInfo"))
         Finally
             File.Delete(Path.Combine(DataPath, "ExceptTxt"))

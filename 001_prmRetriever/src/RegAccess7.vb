@@ -67,7 +67,7 @@ Module RegAccess7
                        ByRef Rslt As Boolean)
         Rslt = True
         Try
-            WritePrivateProfileString(ApName, KeyName, Param, Filename)
+            Rslt = (WritePrivateProfileString(ApName, KeyName, Param, Filename) <> 0)
         Catch ex As Exception
             Rslt = False
         End Try
@@ -160,10 +160,10 @@ Module RegAccess7
             'FileSecurityオブジェクトを取得
             Dim FS As FileSecurity = FI.GetAccessControl()
 
-            '（この例では）Everyoneグループの"フルコントロール"をアクセスルールに加える
+            '（この例では）Everyoneグループの"変更"をアクセスルールに加える
             Dim FSAR As FileSystemAccessRule = _
                 New FileSystemAccessRule("Everyone", _
-                    FileSystemRights.FullControl, _
+                    FileSystemRights.Modify, _
                     AccessControlType.Allow)
             FS.AddAccessRule(FSAR)
 

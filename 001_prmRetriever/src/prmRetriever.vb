@@ -25,11 +25,9 @@ Module prmRetriever
         ProceedCounter = 0
         ExceptCnt = 0
         ExceptTxt = ""
-        If RegWk <> "" Then
-            ExceptTxt = DBPath + "\" + "ExceptTxt"
-            If File.Exists(ExceptTxt) = True Then
-                MakeExceptNameTbl()
-            End If
+        ExceptTxt = DBPath + "\" + "ExceptTxt"
+        If File.Exists(ExceptTxt) = True Then
+            MakeExceptNameTbl()
         End If
 
         Dim ApFullPath As String
@@ -82,14 +80,16 @@ Module prmRetriever
                 Dim Retrieverthread As New Thread( _
                     AddressOf Receive)
                 Retrieverthread.IsBackground = True
-                Retrieverthread.Start()     'スレッドの開始
+                Retrieverthread.Start(mySock)     'スレッドの開始
+            Else
+                mySock.Close()
             End If
         Loop
     End Sub
 
-    Private Sub Receive()
+    Private Sub Receive(ByVal Sock As Socket)
         Dim ClosedFlag As Boolean = False
-        Dim myNet As New NetworkStream(mySock)                  'クライアントとの通信用ストリームを作成
+        Dim myNet As New NetworkStream(Sock, True)                  'クライアントとの通信用ストリームを作成（閉じるとソケットも閉じる）
 
         Dim ms As New MemoryStream()
         Dim resBytes() As Byte = New Byte(4096) {}
@@ -115,7 +115,7 @@ Module prmRetriever
                 Loop While myNet.DataAvailable
                 If ClosedFlag = False Then
                     Dim resMsg = enc.GetString(ms.ToArray())
-                    Dim rCode As String = "OK"
+                    Dim rCode As String = "NG"
                     Receivemtx.WaitOne()
                     Try
                         DBStore(resMsg, rCode)

@@ -57,7 +57,7 @@ Module RegAccess7
     Private Sub PutIni(ByVal ApName As String, ByVal KeyName As String, ByVal Param As String, ByVal Filename As String, ByRef Rslt As Boolean)
         Rslt = True
         Try
-            WritePrivateProfileString(ApName, KeyName, Param, Filename)
+            Rslt = (WritePrivateProfileString(ApName, KeyName, Param, Filename) <> 0)
         Catch ex As Exception
             Rslt = False
         End Try
@@ -125,7 +125,7 @@ Module RegAccess7
         Dim fi As New System.IO.FileInfo(Path)
         Try
             Dim fs As System.Security.AccessControl.FileSecurity = fi.GetAccessControl()
-            Dim rule As System.Security.AccessControl.FileSystemAccessRule = New Security.AccessControl.FileSystemAccessRule("Everyone", Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Allow)
+            Dim rule As System.Security.AccessControl.FileSystemAccessRule = New Security.AccessControl.FileSystemAccessRule("Everyone", Security.AccessControl.FileSystemRights.Modify, System.Security.AccessControl.AccessControlType.Allow)
             fs.AddAccessRule(rule)
             fi.SetAccessControl(fs)
         Catch ex As Exception

@@ -53,6 +53,7 @@ Module RegAccess7
         Try
             Dim PathNameLen As Integer
             PathNameLen = WritePrivateProfileString(ApName, KeyName, Param, Filename)
+            Rslt = (PathNameLen <> 0)
         Catch ex As Exception
             Rslt = False
         End Try
@@ -132,7 +133,7 @@ Module RegAccess7
             Try
                 Fs = IO.File.Create(Pth)
                 'CommonApplicationData内に作成したファイルに対し、
-                'Everyoneだれでもフルアクセス権を付与する。
+                'Everyoneだれでも変更のアクセス権を付与する。
                 AccessRightChange(Pth)
             Finally
                 If Fs IsNot Nothing Then
@@ -151,7 +152,7 @@ Module RegAccess7
     End Function
 
     '-----------------------------------------------------------------------------------
-    '機能      :引数で渡されたフォルダ･ファイル単体に対し、Everyoneだれでもフルアクセス
+    '機能      :引数で渡されたフォルダ･ファイル単体に対し、Everyoneだれでも変更のアクセス
     '           権を付与する。
     '
     '備考      :
@@ -165,10 +166,10 @@ Module RegAccess7
             ' FileSecurityオブジェクトの取得
             Dim fs As System.Security.AccessControl.FileSecurity = di.GetAccessControl()
 
-            ' Everyoneにフルコントロールのアクセス権を追加する
+            ' Everyoneに変更のアクセス権を追加する
             Dim o_rule As New System.Security.AccessControl.FileSystemAccessRule( _
                 "Everyone",
-                System.Security.AccessControl.FileSystemRights.FullControl,
+                System.Security.AccessControl.FileSystemRights.Modify,
                 System.Security.AccessControl.AccessControlType.Allow)
 
             fs.AddAccessRule(o_rule)

@@ -25,7 +25,7 @@ Module RegAccess7
     Private Sub PutIni(ByVal ApName As String, ByVal KeyName As String, ByVal Param As String, ByVal Filename As String, ByRef Rslt As Boolean)
         Rslt = True
         Try
-            WritePrivateProfileString(ApName, KeyName, Param, Filename)
+            Rslt = (WritePrivateProfileString(ApName, KeyName, Param, Filename) <> 0)
         Catch ex As Exception
             Rslt = False
         End Try
@@ -113,7 +113,7 @@ Module RegAccess7
             'アクセス権限を作成する
             'アクセス権限を追加する
             'ファイルにアクセス権限を設定する
-            Dim rule As System.Security.AccessControl.FileSystemAccessRule = New System.Security.AccessControl.FileSystemAccessRule("Everyone", System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Allow)
+            Dim rule As System.Security.AccessControl.FileSystemAccessRule = New System.Security.AccessControl.FileSystemAccessRule("Everyone", System.Security.AccessControl.FileSystemRights.Modify, System.Security.AccessControl.AccessControlType.Allow)
             fileSecurity.AddAccessRule(rule)
             fs.SetAccessControl(fileSecurity)
 

@@ -22,7 +22,7 @@ Module RegAccess7
     Private Sub PutIni(ByVal ApName As String, ByVal KeyName As String, ByVal Param As String, ByVal Filename As String, ByRef Rslt As Boolean)
         Rslt = True
         Try
-            WritePrivateProfileString(ApName, KeyName, Param, Filename)
+            Rslt = (WritePrivateProfileString(ApName, KeyName, Param, Filename) <> 0)
         Catch ex As Exception
             Rslt = False 'false
         End Try
@@ -93,14 +93,14 @@ Module RegAccess7
     End Function
 
     Public Sub AccessRightChange(ByVal Path As String)
-        'FILE ACCESSRIGHTS ALL PERMIT
+        'FILE ACCESSRIGHTS MODIFY PERMIT
         Dim objFile As New IO.FileInfo(Path)
         Dim objFileSecurity As System.Security.AccessControl.FileSecurity
         Dim objAccessRule As System.Security.AccessControl.FileSystemAccessRule
 
         Try
             objFileSecurity = objFile.GetAccessControl
-            objAccessRule = New System.Security.AccessControl.FileSystemAccessRule("Everyone", System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Allow)
+            objAccessRule = New System.Security.AccessControl.FileSystemAccessRule("Everyone", System.Security.AccessControl.FileSystemRights.Modify, System.Security.AccessControl.AccessControlType.Allow)
             objFileSecurity.AddAccessRule(objAccessRule)
             objFile.SetAccessControl(objFileSecurity)
         Catch ex As Exception

@@ -153,7 +153,7 @@ Module prmClientInit
             Try
                 Rtn = GetPrivateProfileString("NETSECTION", _
                                               "prmIPAddress", _
-                                              "", _
+                                              DataArea.IP, _
                                               ParamPayLoad, _
                                               ParamPayLoad.Capacity, _
                                               SetupFile)
@@ -165,7 +165,7 @@ Module prmClientInit
             Try
                 Rtn = GetPrivateProfileString("NETSECTION", _
                                               "prmPortNo", _
-                                              "", _
+                                              DataArea.Port, _
                                               ParamPayLoad, _
                                               ParamPayLoad.Capacity, _
                                               SetupFile)
@@ -177,7 +177,7 @@ Module prmClientInit
             Try
                 Rtn = GetPrivateProfileString("WATCHSECTION", _
                                             "WatchFirst", _
-                                            "", _
+                                            DataArea.WatchFirst, _
                                             ParamPayLoad, _
                                             ParamPayLoad.Capacity, _
                                             SetupFile)

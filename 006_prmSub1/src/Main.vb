@@ -146,7 +146,7 @@ Module prmSub1
     Sub SendServerWork()
 
         Dim MemberInfoArray() As String
-        Dim LogLineCnt As Integer
+        Dim LogLineCnt As Integer = 1
         Dim i As Integer
         Dim RetryCnt As Integer
         Dim LineCount As Integer
@@ -191,8 +191,9 @@ Module prmSub1
                                 If LineCount > 5 Then ReDim Preserve LogWk(LineCount)
                                 LogWk(LineCount) = LineIn
                             Next
+                            If LineCount < 5 OrElse Not IsDate(LogWk(2)) Then Continue While
                         Catch ex As Exception
-
+                            Continue While
                         End Try
                         '１レコード分をログテーブルに格納
                         RetryCnt = RetryCnt + 1
@@ -398,7 +399,7 @@ Module RegAccess7
 
         Rslt = True
         Try
-            WritePrivateProfileString(ApName, KeyName, Param, Filename)
+            Rslt = (WritePrivateProfileString(ApName, KeyName, Param, Filename) <> 0)
         Catch ex As Exception
             'エラー処理
             Rslt = False
@@ -474,9 +475,9 @@ Module RegAccess7
             Dim accessRule As System.Security.AccessControl.FileSystemAccessRule
             info = FileInfo.GetAccessControl()
 
-            'Everyoneに対するFullControlのアクセス権を作成する
+            'Everyoneに対するModifyのアクセス権を作成する
             accessRule = New System.Security.AccessControl.FileSystemAccessRule("Everyone", _
-                System.Security.AccessControl.FileSystemRights.FullControl, _
+                System.Security.AccessControl.FileSystemRights.Modify, _
                 System.Security.AccessControl.AccessControlType.Allow)
 
             'アクセス権を追加する

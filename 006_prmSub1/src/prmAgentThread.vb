@@ -18,7 +18,7 @@ Module prmAgentThread
                     Dim SendBytes() As Byte = Encoding.UTF8.GetBytes(ClientParam)
                     Stream.Write(SendBytes, 0, SendBytes.Length)
                     Stream.Flush()
-                    'サーバーは応答後も接続を閉じないので、応答1回分を読む
+                    'サーバーの応答1回分を読む
                     Size = Stream.Read(Buffer, 0, Buffer.Length)
                     SendResult = (Encoding.UTF8.GetString(Buffer, 0, Size) = "OK")
                 End Using

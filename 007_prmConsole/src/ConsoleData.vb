@@ -36,6 +36,7 @@ Public Const Msg18 As String = "マシンを指定して下さい。"
 Public Const Msg19 As String = "プロセス名を指定して下さい。"
 Public Const Msg20 As String = "プログラム名を指定して下さい。"
 Public Const Msg21 As String = "入力されたプログラム名は未定義です。"
+Public Const Msg22 As String = "登録中にエラーが発生しました。"
 
 ''' <summary>
 ''' These are value names for a window's saved position and size.

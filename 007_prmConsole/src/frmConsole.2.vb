@@ -203,6 +203,8 @@ Partial Public Class frmConsole
         '印刷する
         e.Graphics.DrawString(Mid(PrintData, currentChar + 1), printFont, _
             System.Drawing.Brushes.Black, textLayoutRectP, sf)
+        printFont.Dispose()
+        sf.Dispose()
 
         '次の開始位置を決定
         currentChar = currentChar + charactersOnPage
@@ -314,10 +316,10 @@ Partial Public Class frmConsole
                     End If
                 Loop
                 ' This message appears only if every line was read. An exception leaves the loop
-                ' through the empty Catch, so the user sees no message and the lines read before
-                ' it stay updated.
+                ' through the Catch, which tells the user; the lines read before it stay updated.
                 MsgBox("登録しました。", MsgBoxStyle.OkOnly, "prmConsole")
             Catch err
+                MsgBox(Msg22, MsgBoxStyle.OkOnly, "prmConsole")
             End Try
             ' This runs after the Try whether or not the loop finished. It closes the connection
             ' and then the file.
@@ -407,6 +409,7 @@ Partial Public Class frmConsole
                 Loop
                 MsgBox("登録しました。", MsgBoxStyle.OkOnly, "prmConsole")
             Catch err
+                MsgBox(Msg22, MsgBoxStyle.OkOnly, "prmConsole")
             End Try
             If DBFunctionPrm.DBClose(DBFunctionPrm.cn1, "895") = False Then
                 End

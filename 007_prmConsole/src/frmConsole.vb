@@ -392,6 +392,7 @@ Partial Public Class frmConsole
                 Loop
                 MsgBox(Msg16, MsgBoxStyle.OkOnly, Title)
             Catch ex As Exception
+                MsgBox(Msg22, MsgBoxStyle.OkOnly, Title)
             End Try
             If DBFunctionPrm.DBClose(DBFunctionPrm.cn1, "887") = False Then
                 End
@@ -851,9 +852,9 @@ Partial Public Class frmConsole
             Dim Fn As Integer
 
             Fn = FreeFile()
-            ' Append mode adds to the end of an existing file instead of replacing it. PrintLine
-            ' writes the whole text, header included, and then a line break.
-            FileOpen(Fn, FPass, OpenMode.Append)
+            ' Output mode replaces an existing file. PrintLine writes the whole text, header
+            ' included, and then a line break.
+            FileOpen(Fn, FPass, OpenMode.Output)
             PrintLine(Fn, PrintData)
             FileClose(Fn)
             Cursor.Current = Cursors.Default

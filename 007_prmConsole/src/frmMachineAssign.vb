@@ -227,8 +227,9 @@ Public Class frmMachineAssign
             Next
         End If
 
-        ' The list was rebuilt, so the shown machine is reset. MemberAssign keeps its last value.
+        ' The list was rebuilt, so the shown machine and MemberAssign are reset.
         Label2.Text = "指定マシン："
+        ConsoleData.MemberAssign = ""
 
     End Sub
 
@@ -457,6 +458,10 @@ Public Class frmMachineAssign
 
                 End If
 
+            ElseIf OPFlag = False Then
+                MachineInfoCnt = 0
+            Else
+                OPMachineInfoCnt = 0
             End If
 
             If Not DBClose(cn1, "224") Then
@@ -620,6 +625,10 @@ Public Class frmMachineAssign
 
                 End If
 
+            ElseIf OPFlag = False Then
+                MachineInfoCnt = 0
+            Else
+                OPMachineInfoCnt = 0
             End If
 
             If OPFlag = False Then

@@ -368,9 +368,9 @@ Public Class frmMember
             'ユーザ情報変更
             For i = 1 To UCnt
                 If UserInfoWkMark(i) = True Then
-                    ' The key column follows MemberEntryF: 1 uses UserID, any other value uses
-                    ' MachineID. The ID is kept in UserID for both tables.
-                    If MemberEntryF = 1 Then                    '登録画面からの呼び出し
+                    ' The key column follows MemberEntryF as in Load: 2 uses MachineID, any other
+                    ' value uses UserID. The ID is kept in UserID for both tables.
+                    If MemberEntryF <> 2 Then                   '登録画面からの呼び出し
                         Where = "UserID = " & UserInfoWkTbl(i).UserID.ToString
                     Else
                         Where = "MachineID = " & UserInfoWkTbl(i).UserID.ToString

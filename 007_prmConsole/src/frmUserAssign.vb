@@ -222,6 +222,7 @@ Public Class frmUserAssign
 
         '指定ユーザ表示クリア
         Label2.Text = "指定ユーザ："
+        ConsoleData.MemberAssign = ""
     End Sub
 
     ''' <summary>
@@ -440,6 +441,10 @@ Public Class frmUserAssign
                         userInfoSet2(cCnt, ConsoleData.OPFlag)
                     Next
                 End If
+            ElseIf Not ConsoleData.OPFlag Then
+                ServerData.UserInfoCnt = 0
+            Else
+                ConsoleData.OPUserInfoCnt = 0
             End If
 
             'DB Close
@@ -583,6 +588,10 @@ Public Class frmUserAssign
                         userInfoSet2(cCnt, ConsoleData.OPFlag)
                     Next
                 End If
+            ElseIf Not ConsoleData.OPFlag Then
+                ServerData.UserInfoCnt = 0
+            Else
+                ConsoleData.OPUserInfoCnt = 0
             End If
 
             If Not ConsoleData.OPFlag Then
