@@ -66,6 +66,11 @@ Public Class DialogTests
         Assert.Equal({"ann|0", "bob|1"}, Query("SELECT UserName, SectionCode FROM UserInfo"))
     End Sub
 
+    ' A control of the user or machine assign dialog, by the name that both give it.
+    Private Shared Function Part(ByVal Assign As Form, ByVal Name As String) As Object
+        Return Assign.Controls.Find(Name, True)(0)
+    End Function
+
     <Fact>
     Sub AssignDialogsTakeOnlyTheCurrentChoice()
         ConsoleDatabase("INSERT INTO SectionInfo (SectionName, ParentSectionID) VALUES ('総務', 0), ('経理', 0)",
@@ -78,10 +83,9 @@ Public Class DialogTests
                 For Each Assign As Form In {New frmUserAssign, New frmMachineAssign}
                     Using Assign
                         Assign.Show()
-                        Dim Part = Function(Name As String) CObj(Assign.Controls.Find(Name, True)(0))
-                        Part(If(Kind = 2, "RBSectionEach", "RBSectionAll")).Checked = True
-                        Part("TVSection").SelectedNode = Part("TVSection").Nodes(Node)
-                        Part("ButtonOK").PerformClick()
+                        Part(Assign, If(Kind = 2, "RBSectionEach", "RBSectionAll")).Checked = True
+                        Part(Assign, "TVSection").SelectedNode = Part(Assign, "TVSection").Nodes(Node)
+                        Part(Assign, "ButtonOK").PerformClick()
                     End Using
                 Next
                 Assert.Equal({Kind, 1 - Node, Kind, 1 - Node}, {UserAssignKind, UserInfoCnt, MachineAssignKind, MachineInfoCnt})
@@ -91,13 +95,12 @@ Public Class DialogTests
         For Each Assign As Form In {New frmUserAssign, New frmMachineAssign}
             Using Assign
                 Assign.Show()
-                Dim Part = Function(Name As String) CObj(Assign.Controls.Find(Name, True)(0))
-                Part("btnPick").PerformClick()
-                Part(If(TypeOf Assign Is frmUserAssign, "LBUser", "LBMachine")).SelectedIndex = 0
-                Part("RBPickSection").Checked = True
-                Part("TVSection").SelectedNode = Part("TVSection").Nodes(1)
-                Part("btnPick").PerformClick()
-                Part("ButtonOK").PerformClick()
+                Part(Assign, "btnPick").PerformClick()
+                Part(Assign, If(TypeOf Assign Is frmUserAssign, "LBUser", "LBMachine")).SelectedIndex = 0
+                Part(Assign, "RBPickSection").Checked = True
+                Part(Assign, "TVSection").SelectedNode = Part(Assign, "TVSection").Nodes(1)
+                Part(Assign, "btnPick").PerformClick()
+                Part(Assign, "ButtonOK").PerformClick()
                 Assert.True(Assign.Visible)
             End Using
         Next
