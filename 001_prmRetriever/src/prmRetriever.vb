@@ -14,7 +14,7 @@ Module prmRetriever
     Sub main()
         If UBound(Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)) <> 0 Then End
 
-        SetReg("Software\ProcessRunningMonitor\Server", "LatestKickTime", Format(Now, ""))
+        SetReg(RegKey, "LatestKickTime", Format(Now, ""))
         NetParamGet()
         ApPath = Application.StartupPath
         DBPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\ProcessRunningMonitor"
@@ -47,19 +47,19 @@ Module prmRetriever
 
         'End要求により、終了処理を行う
         Do
-            If GetReg("Software\ProcessRunningMonitor\Server", "EndRequest") = "1" Then
+            If GetReg(RegKey, Endrequest) = "1" Then
                 EndFlag = True
-                SetReg("Software\ProcessRunningMonitor\Server", "EndRequest", "0")
-                SetReg("Software\ProcessRunningMonitor\Server", "CleanUpEndRequerst", "1")
+                SetReg(RegKey, Endrequest, "0")
+                SetReg(RegKey, RegCleanUpEndRequest, "1")
                 Do
-                    If EndFlag = True And ProceedFlag = False And GetReg("Software\ProcessRunningMonitor\Server", "CleanUpworking") <> "1" Then
+                    If EndFlag = True And ProceedFlag = False And GetReg(RegKey, RegCleanUpworking) <> "1" Then
                         If ProcessAliveCheck("prmOldDataCleanUp." + "exe", ("prmOldDataCleanUp." + "exe").Length, NowProcessID) = True Then
                             With Process.GetProcessById(NowProcessID)
                                 .Kill()
                                 .WaitForExit()
                             End With
                         End If
-                        SetReg("Software\ProcessRunningMonitor\Server", "CleanUpEndRequerst", "0")
+                        SetReg(RegKey, RegCleanUpEndRequest, "0")
                         tMain.Abort()
                         tcpL.Stop()
                         End
@@ -365,7 +365,7 @@ Module prmRetriever
 
     Public Sub NetParamGet()
         PortNo = "49500"                           'デフォルトは49500 
-        RegWk = GetReg("Software\ProcessRunningMonitor\Server", "PortNo")
+        RegWk = GetReg(RegKey, RegPort)
         If RegWk <> "" Then
             If IsNumeric(RegWk) Then
                 Dim PortNo As Integer = Integer.Parse(RegWk)

@@ -18,24 +18,24 @@ Module prmOldDataCleanUP
 
         Do
 
-            If RegAccess7.GetReg("Software\ProcessRunningMonitor\Server", "CleanUpEndRequerst") = "1" Then
-                RegAccess7.SetReg("Software\ProcessRunningMonitor\Server", "CleanUpEndRequerst", "0")
+            If RegAccess7.GetReg(RegKey, "CleanUpEndRequerst") = "1" Then
+                RegAccess7.SetReg(RegKey, "CleanUpEndRequerst", "0")
                 End
             End If
 
-            RegWk = RegAccess7.GetReg("Software\ProcessRunningMonitor\Server", "RegTimerTime")
+            RegWk = RegAccess7.GetReg(RegKey, RegTimerTime)
             If RegWk <> "" Then
                 TimerTime = Integer.Parse(RegWk)
             Else
                 TimerTime = 3
             End If
-            RegWk = RegAccess7.GetReg("Software\ProcessRunningMonitor\Server", "RegTimerDay")
+            RegWk = RegAccess7.GetReg(RegKey, RegTimerDay)
             If RegWk <> "" Then
                 TimerDay = Integer.Parse(RegWk)
             Else
                 TimerDay = 2
             End If
-            RegWk = RegAccess7.GetReg("Software\ProcessRunningMonitor\Server", "RegTimerMonth")
+            RegWk = RegAccess7.GetReg(RegKey, RegTimerMonth)
             If RegWk <> "" Then
                 TimerMonth = Integer.Parse(RegWk)
             Else
@@ -49,11 +49,11 @@ Module prmOldDataCleanUP
                 If DateAndTime.Now.Hour = TimerTime Then
                     If Working = False Then
                         If DBPath <> "" Then
-                            If RegAccess7.GetReg("Software\ProcessRunningMonitor\Server", "CleanUpEndRequerst") = "1" Then
-                                RegAccess7.SetReg("Software\ProcessRunningMonitor\Server", "CleanUpEndRequerst", "0")
+                            If RegAccess7.GetReg(RegKey, "CleanUpEndRequerst") = "1" Then
+                                RegAccess7.SetReg(RegKey, "CleanUpEndRequerst", "0")
                                 End
                             End If
-                            RegAccess7.SetReg("Software\ProcessRunningMonitor\Server", "CleanUpworking", "1")
+                            RegAccess7.SetReg(RegKey, "CleanUpworking", "1")
                             If DBOpen(cn1, DBName, DBPath, "1") = False Then End
 
                             If RecordCountGet(cn1, cmd1, dr1, DBPath, "AccessInfo", SelectWhere, Wk_Rec, "2") = False Then
@@ -76,7 +76,7 @@ Module prmOldDataCleanUP
                             End If
                             If DBClose(cn1, "6") = False Then End
                             CompactDB("6")
-                            RegAccess7.SetReg("Software\ProcessRunningMonitor\Server", "CleanUpworking", "0")
+                            RegAccess7.SetReg(RegKey, "CleanUpworking", "0")
                         End If
                         Working = True
                     End If

@@ -13,8 +13,6 @@ Public Class frmInit
     ''' <remarks></remarks>
     ''' -----------------------------------------------------------------------------
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim RegSubKey As String
-        Dim RegWk As String
 
         If txtPort.Text = "" Or Not IsNumeric(txtPort.Text) Then
             MsgBox("ポート番号の指定が正しくありません。", , "prmServerInit")
@@ -28,9 +26,7 @@ Public Class frmInit
                 Exit Sub
             End If
             If 1 <= ipport And ipport <= 65535 Then
-                RegSubKey = "Software\ProcessRunningMonitor\Server"
-                RegWk = "PortNo"
-                Call SetReg(RegSubKey, RegWk, Port)
+                Call SetReg(RegKey, RegPort, Port)
 
                 End
             Else
@@ -52,19 +48,13 @@ Public Class frmInit
     ''' </remarks>
     ''' -----------------------------------------------------------------------------
     Private Sub frmInit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim RegSubKey As String
-        Dim RegWk As String
 
-        RegSubKey = "Software\ProcessRunningMonitor\Server"
-        RegWk = "PortNo"
-        ServerData.RegWk = RegAccess7.GetReg(RegSubKey, RegWk)
+        ServerData.RegWk = RegAccess7.GetReg(RegKey, RegPort)
 
         If (ServerData.RegWk = "") Then
             'レジストリーが設定されていない場合初期値を設定
             txtPort.Text = "49500"
-            RegSubKey = "Software\ProcessRunningMonitor\Server"
-            RegWk = "PortNo"
-            Call SetReg(RegSubKey, RegWk, "49500")
+            Call SetReg(RegKey, RegPort, "49500")
 
             '  --- AccessDbのPath取得
             ServerData.DBPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\ProcessRunningMonitor"
@@ -78,9 +68,7 @@ Public Class frmInit
             txtPort.Text = ServerData.RegWk
         End If
 
-        RegSubKey = "Software\ProcessRunningMonitor\Server"
-        RegWk = "EndRequest"
-        Call DeleteReg(RegSubKey, RegWk)
+        Call DeleteReg(RegKey, Endrequest)
 
     End Sub
 

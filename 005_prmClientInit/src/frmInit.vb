@@ -2,7 +2,7 @@ Public Class frmInit
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         '入力チェック
         If (txtIP.Text = "") Then
-            MsgBox("IPアドレス又はホスト名の指定が正しくありません。", MsgBoxStyle.OkOnly, "prmClientInit")
+            MsgBox("IPアドレス又はホスト名の指定が正しくありません。", MsgBoxStyle.OkOnly, Titlex)
             Exit Sub
         Else
             IP = txtIP.Text
@@ -10,7 +10,7 @@ Public Class frmInit
         ' IsNumeric accepts text such as "1.5", which TryParse rejects, so such text gets the
         ' range message.
         If ((txtPort.Text = "") Or (IsNumeric(txtPort.Text) = False)) Then
-            MsgBox("ポート番号の指定が正しくありません。", MsgBoxStyle.OkOnly, "prmClientInit")
+            MsgBox("ポート番号の指定が正しくありません。", MsgBoxStyle.OkOnly, Titlex)
             Exit Sub
         Else
             Port = txtPort.Text
@@ -19,14 +19,14 @@ Public Class frmInit
             ' are rejected.
             If (Integer.TryParse(Port, PortValue) And (PortValue >= 1) And (PortValue <= 65535)) Then
             Else
-                MsgBox("ポート番号の範囲が正しくありません。", MsgBoxStyle.OkOnly, "prmClientInit")
+                MsgBox("ポート番号の範囲が正しくありません。", MsgBoxStyle.OkOnly, Titlex)
                 Exit Sub
             End If
         End If
         ' This is an exact, case-sensitive match, so typed text such as "online" is rejected.
         If ((cmbMode.Text = "Online") Or (cmbMode.Text = "Offline")) Then
         Else
-            MsgBox("モードの指定が正しくありません。", MsgBoxStyle.OkOnly, "prmClientInit")
+            MsgBox("モードの指定が正しくありません。", MsgBoxStyle.OkOnly, Titlex)
             Exit Sub
         End If
         Mode = cmbMode.Text

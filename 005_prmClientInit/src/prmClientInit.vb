@@ -27,49 +27,31 @@ Module prmClientInit
         DataArea.ApPath = Application.StartupPath
         SetFlag = True
 
-        Dim key As String
-        Dim nm As String
-
-        key = "Software\ProcessRunningMonitor\Client"
-        nm = "wkDir"
-
-        DataArea.RegWk = GetRegX(key, nm)
+        DataArea.RegWk = GetRegX(RegKey, "wkDir")
         If DataArea.RegWk = "" Then
         Else
             If File.Exists(DataArea.RegWk & "\" & "prmClientInit.ini") Then
                 File.Copy(DataArea.RegWk & "\" & "prmClientInit.ini", System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\" & "ProcessRunningMonitor\Client\prmClientInit.ini", True)
             End If
-            key = "Software\ProcessRunningMonitor\Client"
-            nm = "wkDir"
-
-            DeleteRegX(key, nm)
+            DeleteRegX(RegKey, "wkDir")
             SetFlag = False
         End If
 
-        key = "Software\ProcessRunningMonitor\Client"
-        nm = "Mode"
-
-        DataArea.RegWk = GetReg(key, nm)
+        DataArea.RegWk = GetReg(RegKey, RegMode)
         If DataArea.RegWk = "" Then
             SetFlag = False
         Else
             ADataArea.Mode = DataArea.RegWk
         End If
 
-        key = "Software\ProcessRunningMonitor\Client"
-        nm = "IPAddress"
-
-        DataArea.RegWk = GetReg(key, nm)
+        DataArea.RegWk = GetReg(RegKey, RegIP)
         If DataArea.RegWk = "" Then
             SetFlag = False
         Else
             DataArea.IP = DataArea.RegWk
         End If
 
-        key = "Software\ProcessRunningMonitor\Client"
-        nm = "PortNo"
-
-        DataArea.RegWk = GetReg(key, nm)
+        DataArea.RegWk = GetReg(RegKey, RegPort)
         If DataArea.RegWk = "" Then
             SetFlag = False
         Else
@@ -77,30 +59,21 @@ Module prmClientInit
         End If
 
         Try
-            key = "Software\ProcessRunningMonitor\Client"
-            nm = "WatchFirst"
-
-            DataArea.RegWk = GetReg(key, nm)
+            DataArea.RegWk = GetReg(RegKey, RegWatchFirst)
             If DataArea.RegWk = "" Then
                 SetFlag = False
             Else
                 DataArea.WatchFirst = DataArea.RegWk
             End If
 
-            key = "Software\ProcessRunningMonitor\Client"
-            nm = "WatchIntvl"
-
-            DataArea.RegWk = GetReg(key, nm)
+            DataArea.RegWk = GetReg(RegKey, RegWatchIntvl)
             If DataArea.RegWk = "" Then
                 SetFlag = False
             Else
                 DataArea.WatchIntvl = Integer.Parse(DataArea.RegWk)
             End If
 
-            key = "Software\ProcessRunningMonitor\Client"
-            nm = "SendIntvl"
-
-            DataArea.RegWk = GetReg(key, nm)
+            DataArea.RegWk = GetReg(RegKey, RegSendIntvl)
             If DataArea.RegWk = "" Then
                 SetFlag = False
             Else
@@ -109,10 +82,7 @@ Module prmClientInit
 
 
             DataArea.WatchMethod = True
-            key = "Software\ProcessRunningMonitor\Client"
-            nm = "WatchMethod"
-
-            DataArea.RegWk = GetReg(key, nm)
+            DataArea.RegWk = GetReg(RegKey, RegWatchMethod)
             If DataArea.RegWk = "" Then
                 SetFlag = False
             Else

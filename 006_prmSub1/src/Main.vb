@@ -69,13 +69,13 @@ Module prmSub1
         Do
 
             '停止要求 チェック
-            RegWk = RegAccess7.GetReg("Software\ProcessRunningMonitor\Client", EndRequestStab)
+            RegWk = RegAccess7.GetReg(RegKey, EndRequestStab)
 
             If RegWk = "1" Then                             '終了要求あり？
-                RegAccess7.SetReg("Software\ProcessRunningMonitor\Client", EndRequestStab, "0")
+                RegAccess7.SetReg(RegKey, EndRequestStab, "0")
                 End
             ElseIf RegWk = "" Then                          '初期値？
-                RegAccess7.SetReg("Software\ProcessRunningMonitor\Client", EndRequestStab, "0")
+                RegAccess7.SetReg(RegKey, EndRequestStab, "0")
             End If
 
 
@@ -93,11 +93,11 @@ Module prmSub1
                         SendServer()                    'サーバーへの来信通知（ファイルチェック）
                         ProceedFlag = True
                         '終了要求を送ってきてるかもしれないのでチェック
-                        If RegAccess7.GetReg("Software\ProcessRunningMonitor\Client", EndRequestStab) = "1" Then
+                        If RegAccess7.GetReg(RegKey, EndRequestStab) = "1" Then
                             '終了要求が来てきていたらプロセスを再起動しない
                             ProceedFlag = False
                         Else
-                            If RegAccess7.GetReg("Software\ProcessRunningMonitor\Client", "EndRequest") = "1" Then
+                            If RegAccess7.GetReg(RegKey, EndRequest) = "1" Then
                                 '終了要求が来てきていたらプロセスを再起動しない
                                 ProceedFlag = False
                             End If
@@ -105,7 +105,7 @@ Module prmSub1
 
                         If ProceedFlag Then
                             'Watcher再起動
-                            RegAccess7.SetReg("Software\ProcessRunningMonitor\Client", "Urgency", "Urgency")
+                            RegAccess7.SetReg(RegKey, RegUrgency, "Urgency")
                             ProcessFork(True, WatcherPath, "prmWatcher.exe")
                             ProceedFlag = False
                         End If
@@ -160,7 +160,7 @@ Module prmSub1
             If EndFlag Then
                 ProceedFlag = False
             Else
-                If RegAccess7.GetReg("Software\ProcessRunningMonitor\Client", "EndRequest") = "1" Then
+                If RegAccess7.GetReg(RegKey, EndRequest) = "1" Then
                     ProceedFlag = False
                 End If
             End If

@@ -11,8 +11,8 @@ Module prmAgentThread
         Dim Size As Integer
 
         Try
-            IP = RegAccess7.GetReg("Software\ProcessRunningMonitor\Client", "IPAddress")
-            Port = RegAccess7.GetReg("Software\ProcessRunningMonitor\Client", "PortNo")
+            IP = RegAccess7.GetReg(RegKey, RegIP)
+            Port = RegAccess7.GetReg(RegKey, RegPort)
             Using Client As New TcpClient(IP, Integer.Parse(Port))
                 Using Stream As NetworkStream = Client.GetStream()
                     Dim SendBytes() As Byte = Encoding.UTF8.GetBytes(ClientParam)

@@ -317,9 +317,9 @@ Partial Public Class frmConsole
                 Loop
                 ' This message appears only if every line was read. An exception leaves the loop
                 ' through the Catch, which tells the user; the lines read before it stay updated.
-                MsgBox("登録しました。", MsgBoxStyle.OkOnly, "prmConsole")
+                MsgBox(Msg16, MsgBoxStyle.OkOnly, Title)
             Catch err
-                MsgBox(Msg22, MsgBoxStyle.OkOnly, "prmConsole")
+                MsgBox(Msg22, MsgBoxStyle.OkOnly, Title)
             End Try
             ' This runs after the Try whether or not the loop finished. It closes the connection
             ' and then the file.
@@ -407,9 +407,9 @@ Partial Public Class frmConsole
                         End If
                     End If
                 Loop
-                MsgBox("登録しました。", MsgBoxStyle.OkOnly, "prmConsole")
+                MsgBox(Msg16, MsgBoxStyle.OkOnly, Title)
             Catch err
-                MsgBox(Msg22, MsgBoxStyle.OkOnly, "prmConsole")
+                MsgBox(Msg22, MsgBoxStyle.OkOnly, Title)
             End Try
             If DBFunctionPrm.DBClose(DBFunctionPrm.cn1, "895") = False Then
                 End
@@ -495,7 +495,7 @@ Partial Public Class frmConsole
                 ' For example, "#,###,##0" shows 12345 as 12,345 and 0 as 0.
                 MsgBox("稼動プログラム一覧" & vbCrLf & _
                         "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
-                        MsgBoxStyle.OkOnly, "prmConsole")
+                        MsgBoxStyle.OkOnly, Title)
             Case Disp.DispD.Users
                 ' When UserAssignKind is 0, no users were chosen and no search runs. Kind 1
                 ' searches every user in UserInfoTbl. Kind 2 and above keep only users whose
@@ -553,10 +553,10 @@ Partial Public Class frmConsole
                     DispCpuntU = AccessInfoTblCount
                     MsgBox("ユーザ別稼動プログラム一覧" & vbCrLf & _
                             "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
-                            MsgBoxStyle.OkOnly, "prmConsole")
+                            MsgBoxStyle.OkOnly, Title)
                 Else
-                    MsgBox("ユーザを指定して下さい。", _
-                             MsgBoxStyle.OkOnly, "prmConsole")
+                    MsgBox(Msg17, _
+                             MsgBoxStyle.OkOnly, Title)
                 End If
             Case Disp.DispD.Machine
                 ' The kinds mean the same here as for users, applied to MachineInfoTbl and
@@ -605,10 +605,10 @@ Partial Public Class frmConsole
                     DispCpuntM = AccessInfoTblCount
                     MsgBox("マシン別稼動プログラム一覧" & vbCrLf & _
                             "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
-                            MsgBoxStyle.OkOnly, "prmConsole")
+                            MsgBoxStyle.OkOnly, Title)
                 Else
-                    MsgBox("マシンを指定して下さい。", _
-                             MsgBoxStyle.OkOnly, "prmConsole")
+                    MsgBox(Msg18, _
+                             MsgBoxStyle.OkOnly, Title)
                 End If
             Case Disp.DispD.Files
                 If txtFName.Text <> "" Then
@@ -626,10 +626,10 @@ Partial Public Class frmConsole
                     DispCpuntF = AccessInfoTblCount
                     MsgBox("プロセス名指定" & vbCrLf & _
                             "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
-                            MsgBoxStyle.OkOnly, "prmConsole")
+                            MsgBoxStyle.OkOnly, Title)
                 Else
-                    MsgBox("プロセス名を指定して下さい。", _
-                             MsgBoxStyle.OkOnly, "prmConsole")
+                    MsgBox(Msg19, _
+                             MsgBoxStyle.OkOnly, Title)
                 End If
             Case Disp.DispD.Program
                 If txtPName.Text <> "" Then
@@ -673,15 +673,15 @@ Partial Public Class frmConsole
                         DispCpuntP = AccessInfoTblCount
                         MsgBox("プログラム名指定" & vbCrLf & _
                                 "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
-                                MsgBoxStyle.OkOnly, "prmConsole")
+                                MsgBoxStyle.OkOnly, Title)
                     Else
                         ' No process real name contained the text, so no search runs.
-                        MsgBox("入力されたプログラム名は未定義です。", _
-                              MsgBoxStyle.OkOnly, "prmConsole")
+                        MsgBox(Msg21, _
+                              MsgBoxStyle.OkOnly, Title)
                     End If
                 Else
-                    MsgBox("プログラム名を指定して下さい。", _
-                             MsgBoxStyle.OkOnly, "prmConsole")
+                    MsgBox(Msg20, _
+                             MsgBoxStyle.OkOnly, Title)
                 End If
             Case Disp.DispD.Other
                 StopSw = True
@@ -697,7 +697,7 @@ Partial Public Class frmConsole
                 DispCpuntO = AccessInfoTblCount
                 MsgBox("その他" & vbCrLf & _
                         "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
-                        MsgBoxStyle.OkOnly, "prmConsole")
+                        MsgBoxStyle.OkOnly, Title)
         End Select
     End Sub
 

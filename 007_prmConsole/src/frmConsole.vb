@@ -493,7 +493,7 @@ Partial Public Class frmConsole
         If DispDataS = 0 Or PrintData = "" Then
             Cursor.Current = Cursors.Default
             Application.DoEvents()
-            MsgBox("データは表示されていません。", , "prmConsole")
+            MsgBox(Msg8, , Title)
             Exit Sub
         End If
 
@@ -769,7 +769,7 @@ Partial Public Class frmConsole
         If DispDataS = 0 Or PrintData = "" Then
             Cursor.Current = Cursors.Default
             Application.DoEvents()
-            MsgBox("データは表示されていません。", , "prmConsole")
+            MsgBox(Msg8, , Title)
             Exit Sub
         End If
 
@@ -815,7 +815,7 @@ Partial Public Class frmConsole
         If DispDataS = 0 Or PrintData = "" Then
             Cursor.Current = Cursors.Default
             Application.DoEvents()
-            MsgBox("データは表示されていません。", , Title1)
+            MsgBox(Msg8, , Title1)
             Exit Sub
         End If
 
@@ -863,7 +863,7 @@ Partial Public Class frmConsole
             Cursor.Current = Cursors.Default
             Application.DoEvents()
             ' Any failure to open or write the file shows this message and ends the save.
-            MsgBox("ファイル出力中にエラーが発生しました。", , Title1)
+            MsgBox(Msg9, , Title1)
         End Try
     End Sub
 #End Region

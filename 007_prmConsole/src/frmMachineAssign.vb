@@ -166,7 +166,7 @@ Public Class frmMachineAssign
             If ConsoleData.SectionAssign <> "" Then
                 WKSC = "SectionCode = " & ConsoleData.SelectSectionID.ToString
             Else
-                MsgBox("部署が指定されていません。", , "prmConsole")
+                MsgBox(Msg5, , Title)
                 Exit Sub
             End If
         Else

@@ -399,7 +399,7 @@ Public Class frmMember
         End If
 
         ' Shown even when no entries were loaded and nothing was written.
-        MsgBox("登録しました。", MsgBoxStyle.OkOnly, "prmConsole")
+        MsgBox(Msg16, MsgBoxStyle.OkOnly, Title)
     End Sub
 
 End Class

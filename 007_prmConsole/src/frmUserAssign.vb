@@ -154,7 +154,7 @@ Public Class frmUserAssign
                 ' names being unique.
                 strUserInfo = ("SectionCode" + " = " + ConsoleData.SelectSectionID.ToString)
             Else
-                MsgBox("部署が指定されていません。", MsgBoxStyle.OkOnly, "prmConsole")
+                MsgBox(Msg5, MsgBoxStyle.OkOnly, Title)
                 Exit Sub
             End If
         Else
