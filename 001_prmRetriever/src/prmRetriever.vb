@@ -123,9 +123,9 @@ Module prmRetriever
                         Receivemtx.ReleaseMutex()
                     End Try
                     '応答を返す
-                    Dim resmsg_sjis() As Byte = enc.GetBytes(rCode)
+                    Dim resMsgBytes() As Byte = enc.GetBytes(rCode)
                     '書き込む
-                    myNet.Write(resmsg_sjis, 0, resmsg_sjis.Length)
+                    myNet.Write(resMsgBytes, 0, resMsgBytes.Length)
                     myNet.Flush()
                 End If
             Catch e As Exception

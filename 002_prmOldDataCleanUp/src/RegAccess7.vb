@@ -66,16 +66,16 @@ Module RegAccess7
     Public Function GetReg(ByRef key As String, ByRef nm As String) As String
 
         ' データを取り出す
-        Dim key3Path As String
+        Dim IniFilePath As String
 
-        key3Path = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) + "\" + key + ".sreg"
+        IniFilePath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) + "\" + key + ".sreg"
 
-        If System.IO.File.Exists(key3Path) = False Then
+        If System.IO.File.Exists(IniFilePath) = False Then
             GetReg = ""
             Exit Function
         End If
 
-        GetReg = GetIni("REG", nm, "", key3Path)
+        GetReg = GetIni("REG", nm, "", IniFilePath)
 
     End Function
     Public Function GetRegX(ByRef key As String, ByRef nm As String) As String

@@ -95,19 +95,19 @@ Module prmOldDataCleanUP
     End Sub
     Private Function CompactDB(ByVal Sno As String) As Boolean
         Dim JRO As JRO.JetEngine = New JRO.JetEngineClass()
-        Dim strSQL As String
+        Dim CompactPath As String
         CompactDB = True
         Try
-            Dim DB2Path As String
-            Dim srcConnection, disConnection As String
-            DB2Path = DBPath + "\prmDatabase.prm"
-            strSQL = DBPath + "\Compact_prmDatabase.prm"
-            srcConnection = "Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password='DB_PASSWORD_PLACEHOLDER';Data Source=" & DB2Path
-            disConnection = "Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password='DB_PASSWORD_PLACEHOLDER';Data Source=" & strSQL
-            System.IO.File.Delete(strSQL)
-            JRO.CompactDatabase(srcConnection, disConnection)
-            System.IO.File.Copy(strSQL, DB2Path, True)
-            System.IO.File.Delete(strSQL)
+            Dim SourcePath As String
+            Dim srcConnection, dstConnection As String
+            SourcePath = DBPath + "\prmDatabase.prm"
+            CompactPath = DBPath + "\Compact_prmDatabase.prm"
+            srcConnection = "Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password='DB_PASSWORD_PLACEHOLDER';Data Source=" & SourcePath
+            dstConnection = "Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password='DB_PASSWORD_PLACEHOLDER';Data Source=" & CompactPath
+            System.IO.File.Delete(CompactPath)
+            JRO.CompactDatabase(srcConnection, dstConnection)
+            System.IO.File.Copy(CompactPath, SourcePath, True)
+            System.IO.File.Delete(CompactPath)
         Catch
         End Try
     End Function

@@ -32,28 +32,25 @@ Module RegAccess7
     'レジストリの値の取得・設定関数
     Private Function GetIni(ByVal ApName As String, ByVal KeyName As String, ByVal Defaults As String, ByVal Filename As String) As String
 
-        Dim Pathing As String = ""
-        Dim Resize As String
-        Dim Resized As Integer
+        Dim IniValue As String = ""
+        Dim Buffer As String
 
         Try
-            Resize = Space(255)
-            Resized = GetPrivateProfileString(ApName, KeyName, Defaults, Resize, Len(Resize), Filename)
-            Pathing = Left(Resize, InStr(Resize, vbNullChar) - 1)
+            Buffer = Space(255)
+            GetPrivateProfileString(ApName, KeyName, Defaults, Buffer, Len(Buffer), Filename)
+            IniValue = Left(Buffer, InStr(Buffer, vbNullChar) - 1)
         Catch ex As Exception
 
         End Try
 
-        Return Pathing
+        Return IniValue
     End Function
 
     Private Sub PutIni(ByVal ApName As String, ByVal KeyName As String, ByVal Param As String, ByVal Filename As String, ByRef Rslt As Boolean)
 
         Rslt = True
         Try
-            Dim PathNameLen As Integer
-            PathNameLen = WritePrivateProfileString(ApName, KeyName, Param, Filename)
-            Rslt = (PathNameLen <> 0)
+            Rslt = (WritePrivateProfileString(ApName, KeyName, Param, Filename) <> 0)
         Catch ex As Exception
             Rslt = False
         End Try

@@ -51,22 +51,22 @@ Module RegAccess7
         '標準アプリケーションデータレジストリデータを取得する関数<GetRegX>
         '業務アプリケーションデータをファイル形式ではなくレジストリからとりだす関数
 
-        Dim regstr As Microsoft.Win32.RegistryKey
+        Dim rk As Microsoft.Win32.RegistryKey
         Dim buf As String
 
-        regstr = Registry.CurrentUser.OpenSubKey(key, False)
+        rk = Registry.CurrentUser.OpenSubKey(key, False)
 
         GetRegX = ""
-        If regstr Is Nothing Then
+        If rk Is Nothing Then
             Exit Function
         Else
-            buf = regstr.GetValue(nm)
+            buf = rk.GetValue(nm)
             If buf <> Nothing Then
                 GetRegX = buf
             End If
         End If
 
-        regstr.Close()
+        rk.Close()
     End Function
 
 
@@ -128,16 +128,16 @@ Module RegAccess7
     Public Function SetRegX(ByRef key As String, ByRef nm As String, ByRef data As String) As Boolean
         '標準アプリケーションデータレジストリデータを設定する関数<SetRegX>
         '業務アプリケーションデータをファイル形式ではなくレジストリへ書き込む関数
-        Dim regstr As Microsoft.Win32.RegistryKey
+        Dim rk As Microsoft.Win32.RegistryKey
         Dim ret As Boolean
 
-        regstr = Registry.CurrentUser.CreateSubKey(key)
+        rk = Registry.CurrentUser.CreateSubKey(key)
 
-        regstr.SetValue(nm, data)
+        rk.SetValue(nm, data)
 
         ret = True
 
-        regstr.Close()
+        rk.Close()
 
         Return ret
     End Function

@@ -7,7 +7,7 @@ Module prmSub1
 
     Dim UninstallFlag As Boolean                    'アンインストール フラグ
 
-    Dim EndRequestStab As String = "EndRequestSub1"   '終了要求
+    Dim EndRequestSub1 As String = "EndRequestSub1"   '終了要求
 
 
 
@@ -69,13 +69,13 @@ Module prmSub1
         Do
 
             '停止要求 チェック
-            RegWk = RegAccess7.GetReg(RegKey, EndRequestStab)
+            RegWk = RegAccess7.GetReg(RegKey, EndRequestSub1)
 
             If RegWk = "1" Then                             '終了要求あり？
-                RegAccess7.SetReg(RegKey, EndRequestStab, "0")
+                RegAccess7.SetReg(RegKey, EndRequestSub1, "0")
                 End
             ElseIf RegWk = "" Then                          '初期値？
-                RegAccess7.SetReg(RegKey, EndRequestStab, "0")
+                RegAccess7.SetReg(RegKey, EndRequestSub1, "0")
             End If
 
 
@@ -89,11 +89,11 @@ Module prmSub1
                         StabLoopCnt = 0
 
                         'ログ書き込み
-                        PrcessInfoWrite(LogDSFmt)
+                        ProcessInfoWrite(LogDSFmt)
                         SendServer()                    'サーバーへの来信通知（ファイルチェック）
                         ProceedFlag = True
                         '終了要求を送ってきてるかもしれないのでチェック
-                        If RegAccess7.GetReg(RegKey, EndRequestStab) = "1" Then
+                        If RegAccess7.GetReg(RegKey, EndRequestSub1) = "1" Then
                             '終了要求が来てきていたらプロセスを再起動しない
                             ProceedFlag = False
                         Else
@@ -257,7 +257,7 @@ Module prmSub1
 
 
     '記録情報ログファイル書き込み
-    Sub PrcessInfoWrite(ByRef PTBL As LogFmt_STR)
+    Sub ProcessInfoWrite(ByRef PTBL As LogFmt_STR)
         Dim LineWk As String
 
         '書込情報格納
@@ -298,9 +298,9 @@ Module prmSub1
         If Fork Then
             Process.Start(Dvn)
         Else
-            On Error GoTo labelname
+            On Error GoTo PF_END
             Process.GetProcessById(pid).Kill()
-labelname:
+PF_END:
         End If
         For i As Integer = 1 To 10
             If ProcessAliveCheck(ExeName, ExeName.Length, pid) = Fork Then

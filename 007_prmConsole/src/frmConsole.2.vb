@@ -27,9 +27,9 @@ Partial Public Class frmConsole
                 Exit Sub
             Case 1      '稼動プログラム一覧
                 DGV = dgvIchiran
-                ' The row count comes from DispCpuntI, which the last search on this tab stored,
+                ' The row count comes from DispCountI, which the last search on this tab stored,
                 ' not from DGV.Rows.Count. Rows past that count are not output.
-                I = DispCpuntI
+                I = DispCountI
                 For j = 1 To I       '行ループ
                     ' Each row gives five cells in the form c0 Sw c1 Sw c2 Sw2 c3 Sw c4 Sw. The
                     ' last field also gets Sw, so with Sw = "," a row looks like "a,b,c,d,e,".
@@ -43,9 +43,9 @@ Partial Public Class frmConsole
                 DGV = Nothing
             Case 2      'ユーザ別稼動プログラム一覧
                 DGV = dgvUser
-                ' This works the same way as the list above, using dgvUser and DispCpuntU. The
+                ' This works the same way as the list above, using dgvUser and DispCountU. The
                 ' machine, process, program and other lists below use their own grid and count.
-                I = DispCpuntU
+                I = DispCountU
                 For j = 1 To I       '行ループ
                     PrintData = PrintData & DGV.Rows(j - 1).Cells(0).Value.ToString & Sw & DGV.Rows(j - 1).Cells(1).Value.ToString & Sw & DGV.Rows(j - 1).Cells(2).Value.ToString & Sw2 & DGV.Rows(j - 1).Cells(3).Value.ToString & Sw & DGV.Rows(j - 1).Cells(4).Value.ToString & Sw
                     If j <> I Then
@@ -55,7 +55,7 @@ Partial Public Class frmConsole
                 DGV = Nothing
             Case 3      'マシン別稼動プログラム一覧
                 DGV = dgvMachine
-                I = DispCpuntM
+                I = DispCountM
                 For j = 1 To I       '行ループ
                     PrintData = PrintData & DGV.Rows(j - 1).Cells(0).Value.ToString & Sw & DGV.Rows(j - 1).Cells(1).Value.ToString & Sw & DGV.Rows(j - 1).Cells(2).Value.ToString & Sw2 & DGV.Rows(j - 1).Cells(3).Value.ToString & Sw & DGV.Rows(j - 1).Cells(4).Value.ToString & Sw
                     If j <> I Then
@@ -65,7 +65,7 @@ Partial Public Class frmConsole
                 DGV = Nothing
             Case 4      'プロセス名検索
                 DGV = dgvFile
-                I = DispCpuntF
+                I = DispCountF
                 For j = 1 To I       '行ループ
                     PrintData = PrintData & DGV.Rows(j - 1).Cells(0).Value.ToString & Sw & DGV.Rows(j - 1).Cells(1).Value.ToString & Sw & DGV.Rows(j - 1).Cells(2).Value.ToString & Sw2 & DGV.Rows(j - 1).Cells(3).Value.ToString & Sw & DGV.Rows(j - 1).Cells(4).Value.ToString & Sw
                     If j <> I Then
@@ -75,7 +75,7 @@ Partial Public Class frmConsole
                 DGV = Nothing
             Case 5      'プログラム名検索
                 DGV = dgvProgram
-                I = DispCpuntP
+                I = DispCountP
                 For j = 1 To I       '行ループ
                     PrintData = PrintData & DGV.Rows(j - 1).Cells(0).Value.ToString & Sw & DGV.Rows(j - 1).Cells(1).Value.ToString & Sw & DGV.Rows(j - 1).Cells(2).Value.ToString & Sw2 & DGV.Rows(j - 1).Cells(3).Value.ToString & Sw & DGV.Rows(j - 1).Cells(4).Value.ToString & Sw
                     If j <> I Then
@@ -85,7 +85,7 @@ Partial Public Class frmConsole
                 DGV = Nothing
             Case 6      'その他
                 DGV = dgvOther
-                I = DispCpuntO
+                I = DispCountO
                 For j = 1 To I       '行ループ
                     PrintData = PrintData & DGV.Rows(j - 1).Cells(0).Value.ToString & Sw & DGV.Rows(j - 1).Cells(1).Value.ToString & Sw & DGV.Rows(j - 1).Cells(2).Value.ToString & Sw2 & DGV.Rows(j - 1).Cells(3).Value.ToString & Sw & DGV.Rows(j - 1).Cells(4).Value.ToString & Sw
                     If j <> I Then
@@ -457,7 +457,7 @@ Partial Public Class frmConsole
 
     ''' <summary>
     ''' Runs the search for the tab that is currently selected. It stores the hit count in that
-    ''' tab's DispCpunt value, which CSVEdit later uses as its row limit, and reports the count.
+    ''' tab's DispCount value, which CSVEdit later uses as its row limit, and reports the count.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim i As Integer
@@ -491,7 +491,7 @@ Partial Public Class frmConsole
                 IUSort = chkIUS.Checked
                 SelectSection = ""
                 DataEdit(Where, SQLOKSw, IchiranDisp)
-                DispCpuntI = AccessInfoTblCount
+                DispCountI = AccessInfoTblCount
                 ' For example, "#,###,##0" shows 12345 as 12,345 and 0 as 0.
                 MsgBox("稼動プログラム一覧" & vbCrLf & _
                         "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
@@ -550,7 +550,7 @@ Partial Public Class frmConsole
                             End If
                         Next
                     End If
-                    DispCpuntU = AccessInfoTblCount
+                    DispCountU = AccessInfoTblCount
                     MsgBox("ユーザ別稼動プログラム一覧" & vbCrLf & _
                             "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
                             MsgBoxStyle.OkOnly, Title)
@@ -602,7 +602,7 @@ Partial Public Class frmConsole
                             End If
                         Next
                     End If
-                    DispCpuntM = AccessInfoTblCount
+                    DispCountM = AccessInfoTblCount
                     MsgBox("マシン別稼動プログラム一覧" & vbCrLf & _
                             "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
                             MsgBoxStyle.OkOnly, Title)
@@ -623,7 +623,7 @@ Partial Public Class frmConsole
                     IUSort = chkFUS.Checked
                     SelectSection = ""
                     DataEdit(Where, SQLOKSw, Fdisp)
-                    DispCpuntF = AccessInfoTblCount
+                    DispCountF = AccessInfoTblCount
                     MsgBox("プロセス名指定" & vbCrLf & _
                             "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
                             MsgBoxStyle.OkOnly, Title)
@@ -670,7 +670,7 @@ Partial Public Class frmConsole
                         IUSort = chkPUS.Checked
                         SelectSection = ""
                         DataEdit(Where, SQLOKSw, Pdisp)
-                        DispCpuntP = AccessInfoTblCount
+                        DispCountP = AccessInfoTblCount
                         MsgBox("プログラム名指定" & vbCrLf & _
                                 "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
                                 MsgBoxStyle.OkOnly, Title)
@@ -694,7 +694,7 @@ Partial Public Class frmConsole
                 IUSort = chkOUS.Checked
                 SelectSection = ""
                 DataEdit(Where, SQLOKSw, Odisp)
-                DispCpuntO = AccessInfoTblCount
+                DispCountO = AccessInfoTblCount
                 MsgBox("その他" & vbCrLf & _
                         "該当データ数=" & Format(AccessInfoTblCount, "#,###,##0"), _
                         MsgBoxStyle.OkOnly, Title)

@@ -518,10 +518,10 @@ Partial Public Class frmConsole
             Case 1
 
                 With dgvIchiran
-                    ' Grid rows are 0-based, hence i - 1, and DispCpuntI must not exceed the row
+                    ' Grid rows are 0-based, hence i - 1, and DispCountI must not exceed the row
                     ' count. With a count of 0, PrintData stays "", which callers treat as no
                     ' data.
-                    For i As Integer = 1 To DispCpuntI
+                    For i As Integer = 1 To DispCountI
 
                         ' Each cell is padded to its width before MidB cuts it, which gives fixed
                         ' columns of 20, 32, 32, 50 and 50. Sw goes between columns and Sw2 after
@@ -535,7 +535,7 @@ Partial Public Class frmConsole
                         MidB(.Rows(i - 1).Cells(4).Value.ToString.PadRight(50, " "c), 1, 50)
 
                         ' Rows are joined by vbCrLf, with no line break after the last row.
-                        If i <> DispCpuntI Then
+                        If i <> DispCountI Then
                             PrintData = PrintData & vbCrLf
                         End If
 
@@ -544,7 +544,7 @@ Partial Public Class frmConsole
 
             Case 2
                 With dgvUser
-                    For i As Integer = 1 To DispCpuntU
+                    For i As Integer = 1 To DispCountU
 
                         PrintData = PrintData & _
                         MidB(.Rows(i - 1).Cells(0).Value.ToString.PadRight(20, " "c), 1, 20) & Sw & _
@@ -553,7 +553,7 @@ Partial Public Class frmConsole
                         MidB(.Rows(i - 1).Cells(3).Value.ToString.PadRight(50, " "c), 1, 50) & Sw & _
                         MidB(.Rows(i - 1).Cells(4).Value.ToString.PadRight(50, " "c), 1, 50)
 
-                        If i <> DispCpuntU Then
+                        If i <> DispCountU Then
                             PrintData = PrintData & vbCrLf
                         End If
                     Next
@@ -562,7 +562,7 @@ Partial Public Class frmConsole
             Case 3
                 With dgvMachine
 
-                    For i As Integer = 1 To DispCpuntM
+                    For i As Integer = 1 To DispCountM
 
                         PrintData = PrintData & _
                         MidB(.Rows(i - 1).Cells(0).Value.ToString.PadRight(20, " "c), 1, 20) & Sw & _
@@ -571,7 +571,7 @@ Partial Public Class frmConsole
                         MidB(.Rows(i - 1).Cells(3).Value.ToString.PadRight(50, " "c), 1, 50) & Sw & _
                         MidB(.Rows(i - 1).Cells(4).Value.ToString.PadRight(50, " "c), 1, 50)
 
-                        If i <> DispCpuntM Then
+                        If i <> DispCountM Then
                             PrintData = PrintData & vbCrLf
                         End If
                     Next
@@ -580,7 +580,7 @@ Partial Public Class frmConsole
 
                 With dgvFile
 
-                    For i As Integer = 1 To DispCpuntF
+                    For i As Integer = 1 To DispCountF
 
                         PrintData = PrintData & _
                         MidB(.Rows(i - 1).Cells(0).Value.ToString.PadRight(20, " "c), 1, 20) & Sw & _
@@ -589,7 +589,7 @@ Partial Public Class frmConsole
                         MidB(.Rows(i - 1).Cells(3).Value.ToString.PadRight(50, " "c), 1, 50) & Sw & _
                         MidB(.Rows(i - 1).Cells(4).Value.ToString.PadRight(50, " "c), 1, 50)
 
-                        If i <> DispCpuntF Then
+                        If i <> DispCountF Then
                             PrintData = PrintData & vbCrLf
                         End If
                     Next
@@ -599,7 +599,7 @@ Partial Public Class frmConsole
 
                 With dgvProgram
 
-                    For i As Integer = 1 To DispCpuntP
+                    For i As Integer = 1 To DispCountP
 
                         PrintData = PrintData & _
                         MidB(.Rows(i - 1).Cells(0).Value.ToString.PadRight(20, " "c), 1, 20) & Sw & _
@@ -608,7 +608,7 @@ Partial Public Class frmConsole
                         MidB(.Rows(i - 1).Cells(3).Value.ToString.PadRight(50, " "c), 1, 50) & Sw & _
                         MidB(.Rows(i - 1).Cells(4).Value.ToString.PadRight(50, " "c), 1, 50)
 
-                        If i <> DispCpuntP Then
+                        If i <> DispCountP Then
                             PrintData = PrintData & vbCrLf
                         End If
                     Next
@@ -618,7 +618,7 @@ Partial Public Class frmConsole
 
                 With dgvOther
 
-                    For i As Integer = 1 To DispCpuntO
+                    For i As Integer = 1 To DispCountO
 
                         PrintData = PrintData & _
                         MidB(.Rows(i - 1).Cells(0).Value.ToString.PadRight(20, " "c), 1, 20) & Sw & _
@@ -627,7 +627,7 @@ Partial Public Class frmConsole
                         MidB(.Rows(i - 1).Cells(3).Value.ToString.PadRight(50, " "c), 1, 50) & Sw & _
                         MidB(.Rows(i - 1).Cells(4).Value.ToString.PadRight(50, " "c), 1, 50)
 
-                        If i <> DispCpuntO Then
+                        If i <> DispCountO Then
                             PrintData = PrintData & vbCrLf
                         End If
                     Next
