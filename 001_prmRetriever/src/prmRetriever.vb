@@ -18,22 +18,22 @@ Module prmRetriever
         NetParamGet()
         ApPath = Application.StartupPath
         DBPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\ProcessRunningMonitor"
-        DBFullPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\ProcessRunningMonitor" + "\" + "prmDatabase" + "." + Ext
+        DBFullPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\ProcessRunningMonitor\prmDatabase." + Ext
         DBName = "prmDatabase"
         EndFlag = False
         ProceedFlag = False
         ProceedCounter = 0
         ExceptCnt = 0
         ExceptTxt = ""
-        ExceptTxt = DBPath + "\" + "ExceptTxt"
+        ExceptTxt = DBPath + "\ExceptTxt"
         If File.Exists(ExceptTxt) = True Then
             MakeExceptNameTbl()
         End If
 
         Dim ApFullPath As String
         Dim NowProcessID As Integer
-        ApFullPath = IO.Path.Combine(ServerData.ApPath, "prmOldDataCleanUp." + "exe")
-        ProcessFork(True, ApFullPath, "prmOldDataCleanUp." + "exe")
+        ApFullPath = IO.Path.Combine(ServerData.ApPath, "prmOldDataCleanUp.exe")
+        ProcessFork(True, ApFullPath, "prmOldDataCleanUp.exe")
 
         tcpL = New TcpListener(Port)
         tcpL.Start()
@@ -53,7 +53,7 @@ Module prmRetriever
                 SetReg(RegKey, RegCleanUpEndRequest, "1")
                 Do
                     If EndFlag = True And ProceedFlag = False And GetReg(RegKey, RegCleanUpworking) <> "1" Then
-                        If ProcessAliveCheck("prmOldDataCleanUp." + "exe", ("prmOldDataCleanUp." + "exe").Length, NowProcessID) = True Then
+                        If ProcessAliveCheck("prmOldDataCleanUp.exe", "prmOldDataCleanUp.exe".Length, NowProcessID) = True Then
                             With Process.GetProcessById(NowProcessID)
                                 .Kill()
                                 .WaitForExit()
@@ -353,10 +353,10 @@ Module prmRetriever
         Dim ApFullPath As String
         Dim NowProcessID As Integer
         Do
-            If ProcessAliveCheck("prmOldDataCleanUp." + "exe", ("prmOldDataCleanUp." + "exe").Length, NowProcessID) = False Then
+            If ProcessAliveCheck("prmOldDataCleanUp.exe", "prmOldDataCleanUp.exe".Length, NowProcessID) = False Then
                 If EndFlag = False Then
-                    ApFullPath = IO.Path.Combine(ServerData.ApPath, "prmOldDataCleanUp." + "exe")
-                    ProcessFork(True, ApFullPath, "prmOldDataCleanUp." + "exe")
+                    ApFullPath = IO.Path.Combine(ServerData.ApPath, "prmOldDataCleanUp.exe")
+                    ProcessFork(True, ApFullPath, "prmOldDataCleanUp.exe")
                 End If
             End If
             System.Threading.Thread.Sleep(10 * 60 * 1000)

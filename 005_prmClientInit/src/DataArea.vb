@@ -37,7 +37,7 @@ Module DataArea
     Public EndFlag As Boolean
     Public ProceedFlag As Boolean
     Public WkFlag As Boolean
-    Public Const Above6 As Integer = &H6
+    Public Const Above6 As Integer = 6
     Public SendErrFlag As Boolean
     Public OSVersion As Integer
 

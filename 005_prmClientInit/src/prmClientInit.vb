@@ -30,8 +30,8 @@ Module prmClientInit
         DataArea.RegWk = GetRegX(RegKey, "wkDir")
         If DataArea.RegWk = "" Then
         Else
-            If File.Exists(DataArea.RegWk & "\" & "prmClientInit.ini") Then
-                File.Copy(DataArea.RegWk & "\" & "prmClientInit.ini", System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\" & "ProcessRunningMonitor\Client\prmClientInit.ini", True)
+            If File.Exists(DataArea.RegWk & "\prmClientInit.ini") Then
+                File.Copy(DataArea.RegWk & "\prmClientInit.ini", System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\ProcessRunningMonitor\Client\prmClientInit.ini", True)
             End If
             DeleteRegX(RegKey, "wkDir")
             SetFlag = False
@@ -100,7 +100,7 @@ Module prmClientInit
         ParamPayLoad.Capacity = 256
 
         Dim SetupDir = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData)
-        Dim SetupFile As String = SetupDir & "\" & "ProcessRunningMonitor\Client\prmClientInit.ini"
+        Dim SetupFile As String = SetupDir & "\ProcessRunningMonitor\Client\prmClientInit.ini"
 
 
         If SetFlag = False Then

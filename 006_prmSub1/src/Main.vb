@@ -29,10 +29,10 @@ Module prmSub1
 
         '実行監視間隔、ループ回数取得
         Try
-            Configwk = REG_ConfigWatcher.GetValue("EndIntvl", Type.GetType("System.String")).ToString
+            Configwk = REG_ConfigWatcher.GetValue("EndIntvl", GetType(String)).ToString
             EndIntvl = Integer.Parse(Configwk)
 
-            Configwk = REG_ConfigWatcher.GetValue("KickLoop", Type.GetType("System.String")).ToString
+            Configwk = REG_ConfigWatcher.GetValue("KickLoop", GetType(String)).ToString
             KickLoop = Integer.Parse(Configwk)
 
         Catch ex As Exception

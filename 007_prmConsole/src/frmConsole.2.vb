@@ -425,16 +425,16 @@ Partial Public Class frmConsole
 
         ' The help files live under the common application data folder, in the
         ' ProcessRunningMonitor folder.
-        CSIDL_APPDATA = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\" & "ProcessRunningMonitor"
+        CSIDL_APPDATA = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\ProcessRunningMonitor"
         ' When ClientInstall is "Y", the page is taken from the Console\Help subfolder. Otherwise
         ' it comes from Help directly under that folder. ShellExecute opens the HTML file with
         ' whatever program is registered for it.
         If ClientInstall = "Y" Then
             '現状対応なし
-            ShellReturn = ShellExecute(Me.Handle.ToInt32, vbNullString, CSIDL_APPDATA & "\" & "Console\Help\prmHelp.html", _
+            ShellReturn = ShellExecute(Me.Handle.ToInt32, vbNullString, CSIDL_APPDATA & "\Console\Help\prmHelp.html", _
                                         vbNullString, "c:\", 1)
         Else
-            ShellReturn = ShellExecute(Me.Handle.ToInt32, vbNullString, CSIDL_APPDATA & "\" & "Help\prmHelp.html", _
+            ShellReturn = ShellExecute(Me.Handle.ToInt32, vbNullString, CSIDL_APPDATA & "\Help\prmHelp.html", _
                                         vbNullString, "c:\", 1)
         End If
 

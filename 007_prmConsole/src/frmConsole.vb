@@ -410,7 +410,7 @@ Partial Public Class frmConsole
     Private Sub 監視対象除外プロセス登録EToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 監視対象除外プロセス登録EToolStripMenuItem.Click
         OFDE.FileName = ""
         If OFDE.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            IO.File.Copy(OFDE.FileName, DBPath & "\" & "ExceptTxt", True)
+            IO.File.Copy(OFDE.FileName, DBPath & "\ExceptTxt", True)
             MsgBox(Msg16, MsgBoxStyle.OkOnly, Title)
         End If
     End Sub
